@@ -267,7 +267,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs) Handles btnTELSAREX.Click
+    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs) Handles btnMSM.Click
         Process.Start("http://www.fabricante.example/")
     End Sub
 
@@ -400,7 +400,7 @@ Partial Public Class Form1
             Dim openFileDialog1 As OpenFileDialog = New OpenFileDialog()
 
             ' Set filter options and filter index.
-            openFileDialog1.Filter = "telsarex files (*.telsarex)|*.telsarex"
+            openFileDialog1.Filter = "msm files (*.msm)|*.msm"
             openFileDialog1.FilterIndex = 1
             openFileDialog1.RestoreDirectory = True
 
@@ -445,7 +445,7 @@ Partial Public Class Form1
                             datos.MdiParent = Me
                             datos.mvarEstadoForm = 3
                             datos.Tag = -1 'No se le ha copiado ninguna configuración
-                            datos.Importar_Fichero_TELSAREX_Graficos(textoLeido)
+                            datos.Importar_Fichero_MSM_Graficos(textoLeido)
                             datos.Show()
 
                             Me.Cursor = Cursors.Default() 'Se restaura la forma del cursor

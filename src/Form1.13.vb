@@ -133,7 +133,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub btnCerrarTodo_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnCerrarTodo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCerrarTodo.Click
         Try
             If Not IsNothing(EstacionMMB03) Then
 
@@ -168,7 +168,7 @@ Partial Public Class Form1
 
 #End Region
 #Region "EVENTOS BARRA LATERAL"
-    Private Sub SldUltimas_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub SldUltimas_ValueChanged(sender As Object, e As EventArgs) Handles sldHoras.ValueChanged
         Try
             ' A value of 0 means a manual date range, so the date buttons are enabled. Any other
             ' value is a count of recent hours.
@@ -186,9 +186,49 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Try
+            'Conexión guardada; si no hay o no conecta se pide al usuario
+            RUTA = frmSetup.LeerCadenaConexion_Settings()
+            If RUTA = "" OrElse Not ProbarConexionConBD(RUTA) Then frmSetup.ShowDialog()
+
+            'Tema del escritorio guardado
+            If My.Settings.setNameColor <> "" Then
+                StyleManager1.ManagerStyle = My.Settings.setManagerStyle
+                StyleManager1.MetroColorParameters = New DevComponents.DotNetBar.Metro.ColorTables.MetroColorGeneratorParameters(My.Settings.setCanvasColor, My.Settings.setBaseColor)
+            End If
+            Configurar_Estilos_TreeView_Estaciones()
+
+            'Estaciones guardadas (alias<TAB>clave por línea), como las añade frmAddEstacion
+            If My.Settings.ClavesEstaciones <> "" Then
+                For Each linea As String In Split(My.Settings.ClavesEstaciones, vbNewLine)
+                    Dim aclave() As String = Split(linea, vbTab)
+                    Dim iEstacion As Integer = If(IsNothing(EstacionMMB03), 0, EstacionMMB03.Length)
+                    ReDim Preserve EstacionMMB03(iEstacion)
+                    EstacionMMB03(iEstacion).MMB03_ID = CType(aclave(1), Integer)
+                    EstacionMMB03(iEstacion).MMB03_Alias = aclave(0)
+                    Incluir_Estaciones_SubMenu(aclave(0), btnAddEstacion, iEstacion)
+                    EstacionMMB03(iEstacion).Inicializar()
+                Next
+                Actualizar_TreeView()
+            End If
+
+            Cargar_ListasConf_DesdeSettings()
+            nudMuestreo_ValueChanged(nudMuestreo, EventArgs.Empty)
+            Mostrar_Ready(Me, True)
+        Catch ex As Exception
+            MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
+        End Try
     End Sub
-    Private Sub ChkMostrarPtosGraficas_CheckedChanged(sender As Object, e As EventArgs)
+
+    Private Sub tmrClock_Tick(sender As Object, e As EventArgs) Handles tmrClock.Tick
+        lblFechaHora.Text = Format(Now, "HH:mm:ss dd-") & StrConv(MonthName(Now.Month), VbStrConv.ProperCase) & Format(Now, "-yyyy")
+    End Sub
+
+    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
+        Guardar_ListasConf_EnSettings()
+    End Sub
+    Private Sub ChkMostrarPtosGraficas_CheckedChanged(sender As Object, e As EventArgs) Handles chkMostrarPtosGraficas.CheckedChanged
         Try
 
             For Each _Mdii In Me.MdiChildren
@@ -225,7 +265,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub btnExportarBBDD_Click(sender As Object, e As EventArgs)
+    Private Sub btnExportarBBDD_Click(sender As Object, e As EventArgs) Handles btnExportarBBDD.Click
         Try
             Dim mySaveFileDialog As New SaveFileDialog
             mySaveFileDialog.Filter = "csv files (*.csv)|*.csv"

@@ -341,7 +341,7 @@ Partial Public Class Form1
     ''' A stored leaf is checked only when its parent is checked and the option is on. Otherwise it
     ''' is unchecked. Keys with no node in the tree are skipped.
     ''' </summary>
-    Private Sub chkMarcarOperaciones_CheckedChanged(sender As Object, e As EventArgs) 'Aquí es donde se activa el cambio.
+    Private Sub chkMarcarOperaciones_CheckedChanged(sender As Object, e As EventArgs) Handles chkMarcarOperaciones.CheckedChanged 'Aquí es donde se activa el cambio.
         Dim noden As Node = Nothing
         For b = 0 To lstTreeViewPropiedades.Count - 1
             noden = advEstaciones.FindNodeByName(CType(lstTreeViewPropiedades.Keys(b), String))

@@ -168,7 +168,7 @@ Partial Public Class Form1
                                                     ArraySerie = Serie.Amplitud
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_AMPLITUD)
 
-                                                Case CTE_CANALES_ADCP.CANAL_AMPLITUD_BEAM1 '= 5   est_meteo.amp_b1
+                                                Case CTE_CANALES_ADCP.CANAL_AMPL_BEAM1 '= 5   est_meteo.amp_b1
                                                     TipoSerie = "amp_b1"
                                                     ArraySerie = Serie.Amplitud_Beam1
                                                     ' The three beam amplitudes use the unit of the
@@ -176,12 +176,12 @@ Partial Public Class Form1
                                                     ' below do the same with the correlation unit.
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_AMPLITUD)
 
-                                                Case CTE_CANALES_ADCP.CANAL_AMPLITUD_BEAM2 '= 6   est_meteo.amp_b2
+                                                Case CTE_CANALES_ADCP.CANAL_AMPL_BEAM2 '= 6   est_meteo.amp_b2
                                                     TipoSerie = "amp_b2"
                                                     ArraySerie = Serie.Amplitud_Beam2
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_AMPLITUD)
 
-                                                Case CTE_CANALES_ADCP.CANAL_AMPLITUD_BEAM3 '= 7   est_meteo.amp_b3
+                                                Case CTE_CANALES_ADCP.CANAL_AMPL_BEAM3 '= 7   est_meteo.amp_b3
                                                     TipoSerie = "amp_b3"
                                                     ArraySerie = Serie.Amplitud_Beam3
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_AMPLITUD)
@@ -191,17 +191,17 @@ Partial Public Class Form1
                                                     ArraySerie = Serie.Correlacion
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_CORRELACION)
 
-                                                Case CTE_CANALES_ADCP.CANAL_CORRELACION_BEAM1 '= 9   est_meteo.cor_b1
+                                                Case CTE_CANALES_ADCP.CANAL_CORR_BEAM1 '= 9   est_meteo.cor_b1
                                                     TipoSerie = "cor_b1"
                                                     ArraySerie = Serie.Correlacion_Beam1
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_CORRELACION)
 
-                                                Case CTE_CANALES_ADCP.CANAL_CORRELACION_BEAM2 '= 10  est_meteo.cor_b2
+                                                Case CTE_CANALES_ADCP.CANAL_CORR_BEAM2 '= 10  est_meteo.cor_b2
                                                     TipoSerie = "cor_b2"
                                                     ArraySerie = Serie.Correlacion_Beam2
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_CORRELACION)
 
-                                                Case CTE_CANALES_ADCP.CANAL_CORRELACION_BEAM3 '= 11   est_meteo.cor_b3
+                                                Case CTE_CANALES_ADCP.CANAL_CORR_BEAM3 '= 11   est_meteo.cor_b3
                                                     TipoSerie = "cor_b3"
                                                     ArraySerie = Serie.Correlacion_Beam3
                                                     UnidadMedida = EstacionMMB03(j).lstConfig(Sensor).Unidades(CTE_CANALES_ADCP.CANAL_CORRELACION)
@@ -705,6 +705,109 @@ Partial Public Class Form1
             ' On any error, the bar is finished and the message is shown. Stations not yet
             ' processed keep their windows unchanged.
             FuncionDeDelegado_ProgressBar(100)
+            MsgBoxOni(ex.Message, vbCritical, vbOKCancel, "")
+        End Try
+
+    End Sub
+
+    '****************************************************************************
+    'FUNCION:       Actualizar_Graficos_Activos_Comparativa
+    '****************************************************************************
+    ''' <summary>
+    ''' Draws the checked channels of the " Compartiva general boyas" branch (node "-1"): one window
+    ''' per sensor and channel, with one series per station (and depth) read from its sensor table.
+    ''' </summary>
+    Private Sub Actualizar_Graficos_Activos_Comparativa(Optional ByVal NombreNodo As String = "")
+
+        Try
+            If NombreNodo <> "" AndAlso Not NombreNodo.StartsWith("-1_") Then Exit Sub
+            If IsNothing(EstacionMMB03) Then Exit Sub
+            Dim Rama() As DevComponents.AdvTree.Node = advEstaciones.Nodes.Find("-1", True)
+            If Rama.Length = 0 Then Exit Sub
+
+            For Each NodoSensor As DevComponents.AdvTree.Node In Rama(0).Nodes
+                Dim Sensor As CTE_SENSORES = [Enum].Parse(GetType(CTE_SENSORES), NodoSensor.Text.Trim)
+                Dim CodigoSensor As String = Sensor.ToString
+
+                'ADCP y CTD cuelgan los canales de cada capa; OLAS y METEO del propio sensor.
+                Dim NodosCanal As New List(Of DevComponents.AdvTree.Node)
+                For Each NodoHijo As DevComponents.AdvTree.Node In NodoSensor.Nodes
+                    If NodoHijo.Nodes.Count > 0 Then
+                        For Each NodoCanal As DevComponents.AdvTree.Node In NodoHijo.Nodes
+                            NodosCanal.Add(NodoCanal)
+                        Next
+                    Else
+                        NodosCanal.Add(NodoHijo)
+                    End If
+                Next
+
+                For Each NodoCanal In NodosCanal
+                    If NombreNodo <> "" And NombreNodo <> NodoCanal.Name Then Continue For
+                    Dim TituloNuevoGrafico As String = Rama(0).Text & " -  Sensor " & CodigoSensor & ": " & NodoCanal.Text
+                    If Not NodoCanal.Checked Then
+                        'Canal desmarcado: se cierra su ventana de comparación si estaba abierta
+                        Dim GrafAbierto As Form = Crear_Formulario(-1, TituloNuevoGrafico, TIPO_GRAFICO.Cartesiano)
+                        If Not IsNothing(GrafAbierto) Then GrafAbierto.Close()
+                        Continue For
+                    End If
+
+                    'Nombre del nodo: -1_<sensor>_<profundidad>_<canal>
+                    Dim Partes() As String = Split(NodoCanal.Name, "_", 4)
+                    Dim Parametro As Integer = -1
+                    Dim Campo As String = ""
+                    For Each Canal As DictionaryEntry In EstacionMMB03(0).lstCanales(Sensor)
+                        If Canal.Value(0) = Partes(3) Then
+                            Parametro = CInt(Canal.Key)
+                            Campo = Canal.Value(2).Replace("xxxxxxx", "ROUND(conductividadCTD / (1 + 0.02 * (temperaturaCTD - 25)), 4)")
+                        End If
+                    Next
+                    If Parametro = -1 Then Continue For
+
+                    Dim TipoGrafico As TIPO_GRAFICO = TIPO_GRAFICO.Cartesiano
+                    If {"dir", "dirmed", "dismed", "dirviento", "dirrafviento"}.Contains(Partes(3)) And chkDireccionCartesiana.Checked = False Then
+                        TipoGrafico = TIPO_GRAFICO.Polar
+                    End If
+                    Dim ConCapas As Boolean = (Sensor = CTE_SENSORES.ADCP Or Sensor = CTE_SENSORES.CTD)
+                    Dim ProfundidadSensor As Decimal = If(ConCapas, CDec(Partes(2)), 0)
+                    Dim UnidadMedida As String = EstacionMMB03(0).lstConfig(Sensor).Unidades(Parametro)
+
+                    For k As Integer = 0 To EstacionMMB03.Length - 1
+                        Dim strSQL As String = "SELECT datetime" & CodigoSensor & " AS FechaHora, " & Campo & " AS Valor FROM " & CodigoSensor & "_datos WHERE idMMB03 = @id AND datetime" & CodigoSensor & " BETWEEN @fecha1 AND @fecha2"
+                        If ConCapas Then strSQL &= " AND profundidad" & CodigoSensor & " = @prof"
+                        strSQL &= " ORDER BY datetime" & CodigoSensor
+
+                        Dim dtDatos As New DataTable
+                        Using conexionSQL As New MySql.Data.MySqlClient.MySqlConnection(RUTA)
+                            Dim comando As New MySql.Data.MySqlClient.MySqlCommand(strSQL, conexionSQL)
+                            comando.Parameters.AddWithValue("@id", EstacionMMB03(k).MMB03_ID)
+                            comando.Parameters.AddWithValue("@fecha1", mvarFechaIni)
+                            comando.Parameters.AddWithValue("@fecha2", mvarFechaFin)
+                            comando.Parameters.AddWithValue("@prof", ProfundidadSensor)
+                            Dim adaptador As New MySql.Data.MySqlClient.MySqlDataAdapter(comando)
+                            adaptador.Fill(dtDatos)
+                        End Using
+                        If dtDatos.Rows.Count = 0 Then Continue For
+
+                        Dim VecX(dtDatos.Rows.Count - 1) As Date
+                        Dim VecY(dtDatos.Rows.Count - 1) As Double
+                        For r As Integer = 0 To dtDatos.Rows.Count - 1
+                            VecX(r) = CDate(dtDatos.Rows(r)("FechaHora"))
+                            VecY(r) = If(IsDBNull(dtDatos.Rows(r)("Valor")), CTE_NULL, CDbl(dtDatos.Rows(r)("Valor")))
+                        Next
+
+                        Dim NombreSerie As String = EstacionMMB03(k).MMB03_Alias
+                        If ConCapas Then NombreSerie &= " (" & CorreccionDecimal(ProfundidadSensor.ToString) & " m.)"
+
+                        Dim NewGraf As frmGraf_XY_Polar = Crear_Formulario(k, TituloNuevoGrafico, TipoGrafico, EstacionMMB03(k).MMB03_ID, Sensor, Parametro, ProfundidadSensor)
+                        If Not IsNothing(NewGraf) Then
+                            mvarAlgoActualizadoEn_GrafComparativas = True
+                            Mostrar_Datos_Serie(NewGraf, TipoGrafico, NombreSerie, NodoCanal.Text & " (" & UnidadMedida & ")", VecX, VecY, True, 0, False)
+                        End If
+                    Next
+                Next
+            Next
+
+        Catch ex As Exception
             MsgBoxOni(ex.Message, vbCritical, vbOKCancel, "")
         End Try
 

@@ -446,6 +446,7 @@ Partial Public Class Form1
             NomParametro = EstacionMMB03(frmIn.Tag).lstCanales(sensor).Values(Parametro - 1)(2)
 
             For IndEst = 0 To EstacionMMB03.Length - 1
+                IdMMBComparaSql = EstacionMMB03(IndEst).MMB03_ID
 
                 Select Case sensor 'Dependiendo del tipo de sensor solicitado, construir consulta SQL para extraer datos.
                     Case CTE_SENSORES.ADCP
@@ -471,8 +472,8 @@ Partial Public Class Form1
 
                 If Not IsNothing(slProf) AndAlso (slProf.Count > 0) Then
 
-                    ' Only OLAS skips the depth filter here.
-                    If NomSensor = CTE_SENSORES.OLAS.ToString Then
+                    ' OLAS and METEO skip the depth filter, as in the single-station grid.
+                    If NomSensor = CTE_SENSORES.OLAS.ToString Or NomSensor = CTE_SENSORES.METEO.ToString Then
                         strSQL = strSQL & "(SELECT " & NomParametro & " FROM " & NomSensor & "_datos WHERE datetime" & NomSensor & " = ddtt And IdMMB03 = '" & IdMMBComparaSql & "' LIMIT 1) AS 'Prof. = " & strNivel & " m.' , "
                     Else
                         For i = 0 To slProf.Count - 1
@@ -499,7 +500,7 @@ Partial Public Class Form1
 
                 dtDatos = New DataTable
 
-                If ObtenerTabla_FormatoEspecial_TablaTemporalLocal_Graficos(strSQL, IndEst, sensor, mvarFechaIni, mvarFechaFin, dtDatos) = True Then
+                If ObtenerTabla_FormatoEspecial_TablaTemporalLocal_Graficos(strSQL, EstacionMMB03(IndEst).MMB03_ID, sensor, mvarFechaIni, mvarFechaFin, dtDatos) = True Then
 
                     ' "Nombre" is placed right after "Fecha/Hora" and filled with the station
                     ' alias, so rows stay traceable after the merge.

@@ -5,8 +5,8 @@ Module ModComandosSQL
 
 #Region "Variables constantes aplicacion"
     ''8 de mayo: En el final estos parametros deben ser dinamicos y configurables por el usuario.
-    Public CTE_BBDD_USUARIO As String = ""
-    Public CTE_BBDD_PASS As String = ""
+    Public CTE_BBDD_USUARIO As String = "mivatia"
+    Public CTE_BBDD_PASS As String = "mivatia"
     ''Este parametro debe ser de configuracion
     Public RUTA As String = ""
     Public formato_fechahora_sql = "yyyy/MM/dd HH:mm:ss"

@@ -11,7 +11,7 @@ Public Class frmSerial
                 Dim Clave As String = ModClv.AES_Encrypt(NumSerie, ModConstantes.CTE_LLAVE)
                 mvarNumeroSerieCorrecto = True
                 ' Only the encrypted form is stored in the settings.
-                SaveSetting("RaldatroExEc", "Reg", "Key", Clave)
+                SaveSetting("TeruelExEc", "Reg", "key", Clave)
                 Me.Close()
             Else
                 mvarNumeroSerieCorrecto = False

@@ -140,7 +140,7 @@ Public Class frmSetup
 #End Region
 
     Sub ActivarTimer()
-
+        Timer1.Start()
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick

@@ -74,6 +74,13 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend ReadOnly Property Obvimex_Fondo() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("Obvimex_Fondo", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
         Friend ReadOnly Property Placa_MMB03() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("Placa_MMB03", resourceCulture)

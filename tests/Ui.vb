@@ -1,0 +1,93 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's forms on one UI thread with its message loop, as the running program does,
+''' and answers its MsgBoxOni dialogs (frmMetro2) the way a user does: by pressing a button.
+''' </summary>
+Public NotInheritable Class Ui
+
+    Public Const RUTA_PRUEBAS As String = "Database=mivatia;Server=localhost;Uid=mivatia;Pwd=mivatia;persist security info=True;charset=utf8;SslMode=None;"
+
+    ''' <summary>Texts of the messages shown, in order.</summary>
+    Public Shared ReadOnly Mensajes As New List(Of String)
+    ''' <summary>Button pressed on the next messages: "btnUno" (Aceptar / Si) or "btnDos" (No).</summary>
+    Public Shared Boton As String = "btnUno"
+
+    Private Shared _hilo As Thread
+    Private Shared _marshal As Control
+    Private Shared _datosCargados As Boolean = False
+
+    Public Shared Sub Run(accion As Action)
+        Iniciar()
+        Dim fallo As Exception = Nothing
+        _marshal.Invoke(New Action(Sub()
+                                       Try
+                                           accion()
+                                       Catch ex As Exception
+                                           fallo = ex
+                                       End Try
+                                   End Sub))
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString(), fallo)
+    End Sub
+
+    Public Shared Function Run(Of T)(funcion As Func(Of T)) As T
+        Dim r As T
+        Run(Sub() r = funcion())
+        Return r
+    End Function
+
+    ''' <summary>Lets the UI thread process its pending messages (painting, timers) for a while.</summary>
+    Public Shared Sub Esperar(ms As Integer)
+        Dim fin = Date.Now.AddMilliseconds(ms)
+        While Date.Now < fin
+            Run(Sub() Application.DoEvents())
+            Thread.Sleep(20)
+        End While
+    End Sub
+
+    ''' <summary>Loads the schema's test rows into MariaDB (once) and points the program at them.</summary>
+    Public Shared Sub BaseDatos()
+        If Not _datosCargados Then
+            Dim ruta = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Ui).Assembly.Location), "Data", "datos_prueba.sql")
+            Dim p = Process.Start(New ProcessStartInfo("sh", "-c ""mysql < '" & ruta & "'""") With {.UseShellExecute = False})
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New Exception("mysql no pudo cargar " & ruta)
+            _datosCargados = True
+        End If
+        Run(Sub()
+                MivaTia.ModComandosSQL.RUTA = RUTA_PRUEBAS
+                MivaTia.My.Settings.CadenaConexion = RUTA_PRUEBAS
+            End Sub)
+    End Sub
+
+    Private Shared Sub Iniciar()
+        If _hilo IsNot Nothing Then Return
+        Dim listo As New ManualResetEvent(False)
+        _hilo = New Thread(Sub()
+                               _marshal = New Control()
+                               _marshal.CreateControl()
+                               Dim responder As New Windows.Forms.Timer With {.Interval = 50}
+                               AddHandler responder.Tick, AddressOf Responder_Tick
+                               responder.Start()
+                               listo.Set()
+                               Application.Run()
+                           End Sub)
+        _hilo.SetApartmentState(ApartmentState.STA)
+        _hilo.IsBackground = True
+        _hilo.Start()
+        listo.WaitOne()
+    End Sub
+
+    Private Shared Sub Responder_Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim dialogo = TryCast(f, MivaTia.frmMetro2)
+            If dialogo IsNot Nothing AndAlso dialogo.Visible Then
+                Mensajes.Add(dialogo.lblCuerpo.Text)
+                CType(dialogo.Controls.Find(Boton, True)(0), Object).PerformClick()
+            End If
+        Next
+    End Sub
+
+End Class
