@@ -6,7 +6,7 @@ Imports System.Threading
 ''' Runs the program's forms on one UI thread with its message loop, as the running program does,
 ''' and answers its MsgBoxOni dialogs (frmMetro2) the way a user does: by pressing a button.
 ''' </summary>
-Public NotInheritable Class Ui
+Friend NotInheritable Class Ui
 
     Public Const RUTA_PRUEBAS As String = "Database=mivatia;Server=localhost;Uid=mivatia;Pwd=mivatia;persist security info=True;charset=utf8;SslMode=None;"
 
@@ -50,7 +50,7 @@ Public NotInheritable Class Ui
     ''' <summary>Loads the schema's test rows into MariaDB (once) and points the program at them.</summary>
     Public Shared Sub BaseDatos()
         If Not _datosCargados Then
-            Dim ruta = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Ui).Assembly.Location), "Data", "datos_prueba.sql")
+            Dim ruta = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(Ui).Assembly.CodeBase).LocalPath), "Data", "datos_prueba.sql")
             Dim p = Process.Start(New ProcessStartInfo("sh", "-c ""mysql < '" & ruta & "'""") With {.UseShellExecute = False})
             p.WaitForExit()
             If p.ExitCode <> 0 Then Throw New Exception("mysql no pudo cargar " & ruta)
@@ -58,9 +58,27 @@ Public NotInheritable Class Ui
         End If
         Run(Sub()
                 MivaTia.ModComandosSQL.RUTA = RUTA_PRUEBAS
-                MivaTia.My.Settings.CadenaConexion = RUTA_PRUEBAS
+                Ajustes.CadenaConexion = RUTA_PRUEBAS
             End Sub)
     End Sub
+
+    ''' <summary>Clicks a ribbon or menu item (a DotNetBar ButtonItem) as the user's click does.</summary>
+    Public Shared Sub Clic(item As Object)
+        item.GetType().GetMethod("DoClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(item, Nothing)
+    End Sub
+
+    ''' <summary>The program's default form instances (My.Forms) of the UI thread.</summary>
+    Public Shared ReadOnly Property Formularios As Global.MivaTia.My.MyProject.MyForms
+        Get
+            Return Global.MivaTia.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property Ajustes As Global.MivaTia.My.MySettings
+        Get
+            Return Global.MivaTia.My.MySettings.Default
+        End Get
+    End Property
 
     Private Shared Sub Iniciar()
         If _hilo IsNot Nothing Then Return
@@ -86,6 +104,11 @@ Public NotInheritable Class Ui
             If dialogo IsNot Nothing AndAlso dialogo.Visible Then
                 Mensajes.Add(dialogo.lblCuerpo.Text)
                 CType(dialogo.Controls.Find(Boton, True)(0), Object).PerformClick()
+            ElseIf f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then
+                'MsgBox de Visual Basic (Mono): su texto está en el campo msgbox_text
+                Dim campo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                Mensajes.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                f.Close()
             End If
         Next
     End Sub

@@ -2,7 +2,6 @@
 ' PrimaryGrid itself (nested group-header band, column headers with sort marks, rows), scrolls,
 ' lets the user resize columns by dragging a header edge, and on header clicks raises its events
 ' and then sorts or selects as the panel's ColumnHeaderClickBehavior says.
-Imports System.Drawing.Drawing2D
 Imports DevComponents.DotNetBar.SuperGrid.Style
 
 Namespace DevComponents.DotNetBar.SuperGrid
