@@ -273,10 +273,9 @@ Partial Public Class Form1
 
     Private Sub btnFechaIni_Click(sender As Object, e As EventArgs) Handles btnFechaIni.Click
         Try
-            ' Focus must come first, because SendKeys sends Alt+Down to the focused control, which
-            ' opens the date dropdown.
-            dtiFechaIni.Focus()
-            SendKeys.Send("%{DOWN}")
+            ' The calendar is opened directly: SendKeys("%{DOWN}") only reaches an active window,
+            ' which Mono without a window manager never has.
+            dtiFechaIni.IsPopupCalendarOpen = True
         Catch ex As Exception
             'Ignoramos el error.
         End Try
@@ -284,8 +283,7 @@ Partial Public Class Form1
 
     Private Sub btnFechaFin_Click(sender As Object, e As EventArgs) Handles btnFechaFin.Click
         Try
-            dtiFechaFin.Focus()
-            SendKeys.Send("%{DOWN}")
+            dtiFechaFin.IsPopupCalendarOpen = True
         Catch ex As Exception
             'Ignoramos el error.
         End Try

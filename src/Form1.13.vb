@@ -199,7 +199,9 @@ Partial Public Class Form1
             End If
             Configurar_Estilos_TreeView_Estaciones()
 
-            'Estaciones guardadas (alias<TAB>clave por línea), como las añade frmAddEstacion
+            'Estaciones guardadas (alias<TAB>clave por línea), como las añade frmAddEstacion. La lista se
+            'rehace desde cero: si el formulario se cierra y se vuelve a mostrar no se duplican.
+            EstacionMMB03 = Nothing
             If My.Settings.ClavesEstaciones <> "" Then
                 For Each linea As String In Split(My.Settings.ClavesEstaciones, vbNewLine)
                     Dim aclave() As String = Split(linea, vbTab)

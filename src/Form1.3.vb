@@ -61,7 +61,7 @@ Partial Public Class Form1
                 For cont = 0 To lstTreeViewPropiedades.Count - 1
                     ' Record layout is key, value 0, value 1, then value 1 again.
                     ' Cargar_ListasConf_DesdeSettings reads only the first three fields.
-                    strDatos = strDatos & lstTreeViewPropiedades.Keys(cont) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont).Item(0) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont).Item(1) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont).Item(1) & vbCrLf
+                    strDatos = strDatos & lstTreeViewPropiedades.Keys(cont) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont)(0) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont)(1) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont)(1) & vbCrLf
                 Next
 
                 ' Drops the trailing vbCrLf so the loader's Split on vbCrLf yields no empty last
@@ -81,7 +81,7 @@ Partial Public Class Form1
                     ' Eight fields per record: key, value 0, value 1, point 2 x and y, point 3 x
                     ' and y, value 4. Fields 3 to 6 are read back with CInt, so they must stay
                     ' integers.
-                    strDatos = strDatos & lstFormsPropiedades.Keys(cont) & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(0) & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(1) & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(2).x & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(2).y & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(3).x & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(3).y & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(4) & vbCrLf
+                    strDatos = strDatos & lstFormsPropiedades.Keys(cont) & "#@#" & lstFormsPropiedades.GetValueList()(cont)(0) & "#@#" & lstFormsPropiedades.GetValueList()(cont)(1) & "#@#" & lstFormsPropiedades.GetValueList()(cont)(2).x & "#@#" & lstFormsPropiedades.GetValueList()(cont)(2).y & "#@#" & lstFormsPropiedades.GetValueList()(cont)(3).x & "#@#" & lstFormsPropiedades.GetValueList()(cont)(3).y & "#@#" & lstFormsPropiedades.GetValueList()(cont)(4) & vbCrLf
                 Next
 
                 If strDatos <> "" Then strDatos = Mid(strDatos, 1, strDatos.Length - 2)
@@ -203,7 +203,7 @@ Partial Public Class Form1
                 Dim strDatos As String = ""
 
                 For cont = 0 To lstTreeViewPropiedades.Count - 1
-                    strDatos = strDatos & lstTreeViewPropiedades.Keys(cont) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont).Item(0) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont).Item(1) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont).Item(1) & vbCrLf
+                    strDatos = strDatos & lstTreeViewPropiedades.Keys(cont) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont)(0) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont)(1) & "#@#" & lstTreeViewPropiedades.GetValueList()(cont)(1) & vbCrLf
                 Next
 
                 If strDatos <> "" Then strDatos = Mid(strDatos, 1, strDatos.Length - 2)
@@ -219,7 +219,7 @@ Partial Public Class Form1
                 Dim strDatos As String = ""
 
                 For cont = 0 To lstFormsPropiedades.Count - 1
-                    strDatos = strDatos & lstFormsPropiedades.Keys(cont) & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(0) & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(1) & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(2).x & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(2).y & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(3).x & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(3).y & "#@#" & lstFormsPropiedades.GetValueList()(cont).Item(4) & vbCrLf
+                    strDatos = strDatos & lstFormsPropiedades.Keys(cont) & "#@#" & lstFormsPropiedades.GetValueList()(cont)(0) & "#@#" & lstFormsPropiedades.GetValueList()(cont)(1) & "#@#" & lstFormsPropiedades.GetValueList()(cont)(2).x & "#@#" & lstFormsPropiedades.GetValueList()(cont)(2).y & "#@#" & lstFormsPropiedades.GetValueList()(cont)(3).x & "#@#" & lstFormsPropiedades.GetValueList()(cont)(3).y & "#@#" & lstFormsPropiedades.GetValueList()(cont)(4) & vbCrLf
                 Next
 
                 If strDatos <> "" Then strDatos = Mid(strDatos, 1, strDatos.Length - 2)

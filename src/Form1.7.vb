@@ -31,7 +31,7 @@ Partial Public Class Form1
                 If Not IsNothing(EstacionMMB03(Q).lstSeries) Then
                     Series_Anteriores = EstacionMMB03(Q).lstSeries
                 Else
-                    Series_Anteriores.Clear()
+                    Series_Anteriores = New SortedList
                 End If
 
                 Dim mTable_CTD_Datos_Instantaneas As New DataTable

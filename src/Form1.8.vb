@@ -741,10 +741,17 @@ Partial Public Class Form1
                     End If
                 Next
 
+                'Una ventana por canal reúne todas las capas: sólo se cierra si no queda ninguna capa marcada
+                Dim TitulosMarcados As New List(Of String)
+                For Each NodoCanal In NodosCanal
+                    If NodoCanal.Checked Then TitulosMarcados.Add(NodoCanal.Text)
+                Next
+
                 For Each NodoCanal In NodosCanal
                     If NombreNodo <> "" And NombreNodo <> NodoCanal.Name Then Continue For
                     Dim TituloNuevoGrafico As String = Rama(0).Text & " -  Sensor " & CodigoSensor & ": " & NodoCanal.Text
                     If Not NodoCanal.Checked Then
+                        If TitulosMarcados.Contains(NodoCanal.Text) Then Continue For
                         'Canal desmarcado: se cierra su ventana de comparación si estaba abierta
                         Dim GrafAbierto As Form = Crear_Formulario(-1, TituloNuevoGrafico, TIPO_GRAFICO.Cartesiano)
                         If Not IsNothing(GrafAbierto) Then GrafAbierto.Close()

@@ -307,28 +307,40 @@ Public Class frmGraf_XY_Polar
             fichero.RestoreDirectory = True
 
             If fichero.ShowDialog = DialogResult.OK AndAlso fichero.FileName <> "" Then
-                Dim recopTXT As String = ""
-                Dim recopMSM As String = ""
-                Me.Cursor = Cursors.WaitCursor
-                Me.Parent.Cursor = Cursors.WaitCursor
-
-                'Recopilamos los datos del Form en 2 variables (TXT y MSM)
-                If Recopilar_Datos_Actuales(recopTXT, recopMSM) Then
-                    Using writer As New StreamWriter(fichero.FileName, False, System.Text.Encoding.UTF8)
-                        Select Case UCase(Path.GetExtension(fichero.FileName))
-                            Case ".TXT"         '.TXT     Sin codificacion
-                                writer.WriteLine(recopTXT)
-                            Case ".MSM"         '.MSM     Codificada
-                                writer.WriteLine(recopMSM)
-                            Case ".CSV"         '.CSV     Excel
-                                writer.WriteLine(recopTXT.Replace(Chr(9), ",").Replace(Chr(13) & Chr(10), "," & Chr(13) & Chr(10)))
-                        End Select
-                    End Using
-                    MsgBoxOni("Fichero guardado.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
-                End If
-                Me.Cursor = Cursors.Default
-                Me.Parent.Cursor = Cursors.Default
+                Exportar_Fichero(fichero.FileName)
             End If
+        Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes the window to the file chosen in the dialog, in the format of its extension: .txt, .csv or .msm.
+    ''' </summary>
+    Private Sub Exportar_Fichero(ruta As String)
+        Try
+            Dim recopTXT As String = ""
+            Dim recopMSM As String = ""
+            Me.Cursor = Cursors.WaitCursor
+            Me.Parent.Cursor = Cursors.WaitCursor
+
+            'Recopilamos los datos del Form en 2 variables (TXT y MSM)
+            If Recopilar_Datos_Actuales(recopTXT, recopMSM) Then
+                Using writer As New StreamWriter(ruta, False, System.Text.Encoding.UTF8)
+                    Select Case UCase(Path.GetExtension(ruta))
+                        Case ".TXT"         '.TXT     Sin codificacion
+                            writer.WriteLine(recopTXT)
+                        Case ".MSM"         '.MSM     Codificada
+                            writer.WriteLine(recopMSM)
+                        Case ".CSV"         '.CSV     Excel
+                            writer.WriteLine(recopTXT.Replace(Chr(9), ",").Replace(Chr(13) & Chr(10), "," & Chr(13) & Chr(10)))
+                    End Select
+                End Using
+                MsgBoxOni("Fichero guardado.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
+            End If
+            Me.Cursor = Cursors.Default
+            Me.Parent.Cursor = Cursors.Default
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")

@@ -45,8 +45,9 @@ Public Class frmImagenes
     Private Sub frmImagen_SizeChanged(sender As System.Object, e As System.EventArgs) Handles Me.SizeChanged
         Try
 
-            ' This skips sizing events raised inside InitializeComponent before Text is assigned.
-            If sender.text = "" Then Exit Sub
+            ' This skips sizing events raised inside InitializeComponent, before the window has
+            ' its place in Form1.
+            If sender.Parent Is Nothing Then Exit Sub
             ' Load and this handler set this flag so that their own size changes do not re-enter.
             If mvarActualizandoPropiedadesPorCodigo Then Exit Sub
             mvarActualizandoPropiedadesPorCodigo = True
@@ -395,13 +396,13 @@ Public Class frmImagenes
             ' An empty grid ends the save silently without a message.
             If dgvImagenes.Rows.Count = 0 Then Exit Sub
             If dgvImagenes.SelectedRows.Count = 0 Then
-                MsgBox("No ha seleccionado ninguna foto.", vbInformation)
+                MsgBoxOni("No ha seleccionado ninguna foto.", vbInformation, vbOKCancel, "")
                 Exit Sub
             End If
             ' MultiSelect is off, so there is at most one selected row.
             Dim iRow As Integer = dgvImagenes.SelectedRows.Item(0).Index
             If iRow < 0 Then
-                MsgBox("No ha seleccionado ninguna foto.", vbInformation)
+                MsgBoxOni("No ha seleccionado ninguna foto.", vbInformation, vbOKCancel, "")
                 Exit Sub
             End If
             Dim sfd As New SaveFileDialog
@@ -412,13 +413,13 @@ Public Class frmImagenes
             If sfd.FileName <> "" Then
                 Dim Ruta As String = sfd.FileName
                 If Guardar_Imagen(iRow, Ruta) Then
-                    MsgBox("Foto guardada correctamenete.", vbInformation)
+                    MsgBoxOni("Foto guardada correctamenete.", vbInformation, vbOKCancel, "")
                 Else
-                    MsgBox("Ha ocurrido un error al guardar la foto.", vbExclamation)
+                    MsgBoxOni("Ha ocurrido un error al guardar la foto.", vbExclamation, vbOKCancel, "")
                 End If
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, vbCritical, "Error al guardar imagen (1)")
+            MsgBoxOni(ex.Message, vbCritical, vbOKCancel, "Error al guardar imagen (1)")
         End Try
     End Sub
     Private Function Guardar_Imagen(ByVal filaSel As Integer, ByVal nombreRuta As String) As Boolean
@@ -426,9 +427,8 @@ Public Class frmImagenes
 
             Dim bm As Bitmap = dgvImagenes.Item("cImg", filaSel).Value
             Dim ms As New IO.MemoryStream
-            ' Save(path) picks the format from the bitmap itself. The .jpg filter only sets the
-            ' file name.
-            bm.Save(nombreRuta)
+            ' Saved as JPEG, whatever the format of the picture in the database.
+            bm.Save(nombreRuta, System.Drawing.Imaging.ImageFormat.Jpeg)
             Return True
         Catch ex As Exception
             Return False

@@ -119,6 +119,9 @@ Public Class frmPosicionBoyas
                   "ORDER BY idMMB03, datetimeMMB03 DESC"
 
             If ObtenerTabla(SQL, da, dt) Then
+                ' Clearing the source first makes the grid rebuild its columns on every
+                ' reload, and leaves it empty when the range has no positions.
+                dgvResultados.DataSource = Nothing
                 If dt.Rows.Count > 0 Then
                     For i = 0 To dt.Rows.Count - 1
                         Try
@@ -142,9 +145,6 @@ Public Class frmPosicionBoyas
                         End Try
                     Next
 
-                    ' Clearing the source first makes the grid rebuild its columns on every
-                    ' reload.
-                    dgvResultados.DataSource = Nothing
                     dgvResultados.DataSource = dt
                     dgvResultados.Visible = True
                     dgvResultados.AutoResizeColumns()

@@ -198,6 +198,12 @@ Namespace GMap.NET.WindowsForms
             If e.Button = DragButton Then dragging = False
         End Sub
 
+        ' As GMap.NET does, the map takes the focus when the pointer enters it, so the wheel zooms it.
+        Protected Overrides Sub OnMouseEnter(e As EventArgs)
+            MyBase.OnMouseEnter(e)
+            Focus()
+        End Sub
+
         Protected Overrides Sub OnMouseLeave(e As EventArgs)
             MyBase.OnMouseLeave(e)
             tipMarker = Nothing
