@@ -445,10 +445,6 @@ Partial Public Class frmSuperGridResultados
 
                 Next
 
-                ' When no other saved configuration remains, nothing is saved and the menu entry
-                ' is not removed.
-                If strNuevaConf = "" Then Exit Sub
-
                 My.Settings.ConfigSuperGrid = strNuevaConf
                 My.Settings.Save()
 

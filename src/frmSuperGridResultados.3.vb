@@ -57,7 +57,7 @@ Partial Public Class frmSuperGridResultados
 
                 ' The sixteen channel values add up to more than zero when any header colour is
                 ' set. A visible column with all channels zero is not saved.
-                If (Backgrounddefault.Color1.A + Backgrounddefault.Color1.R + Backgrounddefault.Color1.G + Backgrounddefault.Color1.B + Backgrounddefault.Color2.A + Backgrounddefault.Color2.R + Backgrounddefault.Color2.G + Backgrounddefault.Color2.B + Backgroundover.Color1.A + Backgroundover.Color1.R + Backgroundover.Color1.G + Backgroundover.Color1.B + Backgroundover.Color2.A + Backgroundover.Color2.R + Backgroundover.Color2.G + Backgroundover.Color2.B > 0) Or (item.visible = False) Then
+                If (CInt(Backgrounddefault.Color1.A) + Backgrounddefault.Color1.R + Backgrounddefault.Color1.G + Backgrounddefault.Color1.B + Backgrounddefault.Color2.A + Backgrounddefault.Color2.R + Backgrounddefault.Color2.G + Backgrounddefault.Color2.B + Backgroundover.Color1.A + Backgroundover.Color1.R + Backgroundover.Color1.G + Backgroundover.Color1.B + Backgroundover.Color2.A + Backgroundover.Color2.R + Backgroundover.Color2.G + Backgroundover.Color2.B > 0) Or (item.visible = False) Then
                     a = a + 1
                     colores.Inicializar(a)
                     ' Each column record is "#@#" followed by name, visibility and the sixteen
