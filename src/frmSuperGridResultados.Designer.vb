@@ -290,6 +290,8 @@ Partial Class frmSuperGridResultados
         '
         Me.imgLstSuperGrid.ImageStream = CType(resources.GetObject("imgLstSuperGrid.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.imgLstSuperGrid.TransparentColor = System.Drawing.Color.Transparent
+        Me.imgLstSuperGrid.Images.SetKeyName(0, "Sensor_ADCP.jpg")
+        Me.imgLstSuperGrid.Images.SetKeyName(1, "Sensor_CTD.jpg")
         '
         'MetroShell1
         '
