@@ -3,15 +3,6 @@ Imports MivaTia
 ''' <summary>Jobs 1-5: start behind the licence check, clock, maker's page, connection, stations.</summary>
 Public Class ArranqueTests
 
-    Private Shared Function Principal() As Form1
-        Ui.BaseDatos()
-        Return Ui.Run(Function()
-                          Dim f = Ui.Formularios.Form1
-                          If Not f.Visible Then f.Show()
-                          Return f
-                      End Function)
-    End Function
-
     <Fact>
     Public Sub Job01_SerieIncorrectaRechazada_YPrincipalConCinta()
         Ui.Run(Sub()
@@ -25,7 +16,7 @@ Public Class ArranqueTests
                    Assert.True(dlg.Visible)
                    dlg.Close()
                End Sub)
-        Dim f = Principal()
+        Dim f = Ui.Principal()
         Ui.Run(Sub()
                    Assert.True(f.IsMdiContainer)
                    Assert.True(f.Metro.Visible)
@@ -36,7 +27,7 @@ Public Class ArranqueTests
 
     <Fact>
     Public Sub Job02_RelojMuestraLaHoraActual()
-        Dim f = Principal()
+        Dim f = Ui.Principal()
         Ui.Esperar(1500)
         Dim texto = Ui.Run(Function() f.lblFechaHora.Text)
         Assert.StartsWith(Format(Now, "HH:mm").Substring(0, 4), texto)
@@ -55,7 +46,7 @@ Public Class ArranqueTests
         IO.File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" > '" & salida & "'" & vbLf)
         Process.Start("chmod", "+x " & script).WaitForExit()
         Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Dim f = Principal()
+        Dim f = Ui.Principal()
         Dim fallo As Exception = Nothing
         Try
             Ui.Run(Sub() Ui.Clic(f.btnMSM))
@@ -102,7 +93,7 @@ Public Class ArranqueTests
 
     <Fact>
     Public Sub Job05_AnadirEstacion_ClaveBuenaYMala()
-        Dim f = Principal()
+        Dim f = Ui.Principal()
         Ui.Run(Sub()
                    Ui.Ajustes.ClavesEstaciones = ""
                    Dim dlg As New frmAddEstacion

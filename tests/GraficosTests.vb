@@ -11,24 +11,13 @@ Public Class GraficosTests
 
     ''' <summary>Form1 with stations MMB03_A (node "0") and MMB03_B (node "1"), last 72 hours, no chart open, nothing checked.</summary>
     Private Shared Function Principal() As Form1
-        Ui.BaseDatos()
-        Dim f = Ui.Run(Function()
-                           Dim x = Ui.Formularios.Form1
-                           If Not x.Visible Then x.Show()
-                           Return x
-                       End Function)
+        Dim f = Ui.Principal()
         Ui.Run(Sub()
                    Dim n0 = f.advEstaciones.FindNodeByName("0"), n1 = f.advEstaciones.FindNodeByName("1")
                    If n0 Is Nothing OrElse n1 Is Nothing OrElse n0.Text <> " MMB03_A" OrElse n1.Text <> " MMB03_B" Then
                        Ui.Ajustes.ClavesEstaciones = ""
-                       For Each par In {({"MMB03_A", "101"}), ({"MMB03_B", "102"})}
-                           Dim dlg As New frmAddEstacion
-                           dlg.Show()
-                           dlg.cmbEstaciones.Text = par(0)
-                           dlg.txtClave.Text = par(1)
-                           dlg.btnAceptar.PerformClick()
-                           dlg.Close()
-                       Next
+                       Ui.AnadirEstacion("MMB03_A", "101")
+                       Ui.AnadirEstacion("MMB03_B", "102")
                    End If
                    For Each c In f.MdiChildren
                        c.Close()

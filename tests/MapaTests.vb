@@ -17,12 +17,7 @@ Public Class MapaTests
                           For Each estacion In {"MMB03_A", "MMB03_B"}
                               Dim clave = If(estacion = "MMB03_A", "101", "102")
                               If IsNothing(EstacionMMB03) OrElse EstacionMMB03(0).IndexOf(CInt(clave)) < 0 Then
-                                  Dim dlg As New frmAddEstacion
-                                  dlg.Show()
-                                  dlg.cmbEstaciones.Text = estacion
-                                  dlg.txtClave.Text = clave
-                                  dlg.btnAceptar.PerformClick()
-                                  dlg.Close()
+                                  Ui.AnadirEstacion(estacion, clave)
                               End If
                           Next
                           Dim t0 = UltimaHora()

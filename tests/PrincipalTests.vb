@@ -9,22 +9,10 @@ Public Class PrincipalTests
     ''' <summary>Form1 shown, with MMB03_A added (frmAddEstacion) when it is not loaded, no chart window, the
     ''' switch off and (unless told not to) nothing checked; returns MMB03_A's station index.</summary>
     Private Shared Function Principal(ByRef f As Form1, Optional desmarcarTodo As Boolean = True) As Integer
-        Ui.BaseDatos()
-        f = Ui.Run(Function()
-                       Dim x = Ui.Formularios.Form1
-                       If Not x.Visible Then x.Show()
-                       Return x
-                   End Function)
+        f = Ui.Principal()
         Dim indice = IndiceA()
         If indice = -1 Then
-            Ui.Run(Sub()
-                       Dim dlg As New frmAddEstacion
-                       dlg.Show()
-                       dlg.cmbEstaciones.Text = "MMB03_A"
-                       dlg.txtClave.Text = "101"
-                       dlg.btnAceptar.PerformClick()
-                       dlg.Close()
-                   End Sub)
+            Ui.Run(Sub() Ui.AnadirEstacion("MMB03_A", "101"))
             indice = IndiceA()
         End If
         Dim principalForm = f

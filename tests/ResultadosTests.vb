@@ -4,24 +4,6 @@ Imports DevComponents.DotNetBar.SuperGrid
 ''' <summary>Job 15: the results grid (frmSuperGridResultados) opened from Form1's btnSuperGrid.</summary>
 Public Class ResultadosTests
 
-    ''' <summary>Form1 behind the check with station MMB03_A added, as job 5 does.</summary>
-    Private Shared Function Principal() As Form1
-        Ui.BaseDatos()
-        Return Ui.Run(Function()
-                          Dim f = Ui.Formularios.Form1
-                          If Not f.Visible Then f.Show()
-                          If Not f.btnAddEstacion.SubItems.Cast(Of Object).Any(Function(i) i.Text = "MMB03_A") Then
-                              Dim dlg As New frmAddEstacion
-                              dlg.Show()
-                              dlg.cmbEstaciones.Text = "MMB03_A"
-                              dlg.txtClave.Text = "101"
-                              dlg.btnAceptar.PerformClick()
-                              dlg.Close()
-                          End If
-                          Return f
-                      End Function)
-    End Function
-
     ''' <summary>btnSuperGrid, then the station picked from btnEstaciones over the given range; waits for the grid.</summary>
     Private Shared Function AbrirConDatos(f As Form1, desde As Date, hasta As Date) As frmSuperGridResultados
         Dim g = Ui.Run(Function()
@@ -72,7 +54,7 @@ Public Class ResultadosTests
 
     <Fact>
     Public Sub Job15_TablaGlobal_UnaFilaPorHora_ConCabecerasPorSensor()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Dim desde = Now.AddHours(-24), hasta = Now
         Dim g = AbrirConDatos(f, desde, hasta)
         Ui.Run(Sub()
@@ -104,7 +86,7 @@ Public Class ResultadosTests
     ''' </summary>
     <Fact>
     Public Sub Disenos_GuardarAplicarYBorrar_ConCabeceraColoreada()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Dim anterior = Ui.Run(Function() Ui.Ajustes.ConfigSuperGrid)
         Dim responder As Windows.Forms.Timer = Nothing
         Try
@@ -178,7 +160,7 @@ Public Class ResultadosTests
     ''' </summary>
     <Fact>
     Public Sub MismaEstacion_AmpliarYRecortarElRango()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Dim t0 = Now
         Dim g = AbrirConDatos(f, t0.AddHours(-24), t0.AddHours(-12))
         Dim pg = g.superGridControl1.PrimaryGrid

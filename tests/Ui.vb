@@ -80,6 +80,30 @@ Friend NotInheritable Class Ui
         End Get
     End Property
 
+    ''' <summary>Form1 shown (behind the licence check), with the station added through frmAddEstacion as
+    ''' the user adds it (job 5) when it is not in the station menu yet.</summary>
+    Public Shared Function Principal(Optional estacion As String = "", Optional clave As String = "") As MivaTia.Form1
+        BaseDatos()
+        Return Run(Function()
+                       Dim f = Formularios.Form1
+                       If Not f.Visible Then f.Show()
+                       If estacion <> "" AndAlso Not f.btnAddEstacion.SubItems.Cast(Of Object).Any(Function(i) i.Text = estacion) Then
+                           AnadirEstacion(estacion, clave)
+                       End If
+                       Return f
+                   End Function)
+    End Function
+
+    ''' <summary>Adds a station through frmAddEstacion (on the UI thread).</summary>
+    Public Shared Sub AnadirEstacion(estacion As String, clave As String)
+        Dim dlg As New MivaTia.frmAddEstacion
+        dlg.Show()
+        dlg.cmbEstaciones.Text = estacion
+        dlg.txtClave.Text = clave
+        dlg.btnAceptar.PerformClick()
+        dlg.Close()
+    End Sub
+
     Private Shared Sub Iniciar()
         If _hilo IsNot Nothing Then Return
         Dim listo As New ManualResetEvent(False)

@@ -4,24 +4,6 @@ Imports DevComponents.DotNetBar.Metro.ColorTables
 ''' <summary>Jobs 17-20: station summary, desktop theme, images and viewer, messages.</summary>
 Public Class VentanasTests
 
-    ''' <summary>The main window, with station MMB03_A added as a user adds it (job 5).</summary>
-    Private Shared Function Principal() As Form1
-        Ui.BaseDatos()
-        Return Ui.Run(Function()
-                          Dim f = Ui.Formularios.Form1
-                          If Not f.Visible Then f.Show()
-                          If Not f.btnAddEstacion.SubItems.Cast(Of Object).Any(Function(i) i.Text = "MMB03_A") Then
-                              Dim dlg As New frmAddEstacion
-                              dlg.Show()
-                              dlg.cmbEstaciones.Text = "MMB03_A"
-                              dlg.txtClave.Text = "101"
-                              dlg.btnAceptar.PerformClick()
-                              dlg.Close()
-                          End If
-                          Return f
-                      End Function)
-    End Function
-
     Private Shared Function Elemento(boton As DevComponents.DotNetBar.ButtonItem, texto As String) As Object
         Return boton.SubItems.Cast(Of Object).First(Function(i) i.Text = texto)
     End Function
@@ -30,7 +12,7 @@ Public Class VentanasTests
 
     <Fact>
     Public Sub Job17_ResumenDeEstacion_UltimaFilaYConfiguracion()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Ui.Run(Sub()
                    Ui.Clic(Elemento(f.btnAddEstacion, "MMB03_A"))
                    Dim r = f.MdiChildren.OfType(Of frmResumenInfo).Single(Function(x) x.Text = "Resumen informativo de la Estación: MMB03_A")
@@ -56,7 +38,7 @@ Public Class VentanasTests
 
     <Fact>
     Public Sub Job18_TemaElegido_AplicadoAlVolverAArrancar()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Dim antes = Ui.Run(Function() New Object() {Ui.Ajustes.setNameColor, Ui.Ajustes.setBaseColor, Ui.Ajustes.setCanvasColor, Ui.Ajustes.setManagerStyle})
         Try
             Dim verde = Color.FromArgb(33, 115, 70)
@@ -94,7 +76,7 @@ Public Class VentanasTests
 
     <Fact>
     Public Sub Job18_Tradicional_SinGamaConocida_GuardaEstiloYDejaLosColores()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Dim antes = Ui.Run(Function() New Object() {Ui.Ajustes.setNameColor, Ui.Ajustes.setBaseColor, Ui.Ajustes.setCanvasColor, Ui.Ajustes.setManagerStyle})
         Try
             Ui.Run(Sub()
@@ -125,7 +107,7 @@ Public Class VentanasTests
 
     <Fact>
     Public Sub Job19_Imagenes_ListaVisorYGuardarJpeg()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Dim ruta = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_foto_" & Guid.NewGuid.ToString("N") & ".jpg")
         Ui.Mensajes.Clear()
         Ui.Run(Sub()
@@ -177,7 +159,7 @@ Public Class VentanasTests
 
     <Fact>
     Public Sub Job19_FechaFinalAnterior_AvisaYNoLista()
-        Dim f = Principal()
+        Dim f = Ui.Principal("MMB03_A", "101")
         Ui.Mensajes.Clear()
         Ui.Run(Sub()
                    Ui.Clic(f.btnImagenes)
