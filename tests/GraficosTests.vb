@@ -15,7 +15,10 @@ Public Class GraficosTests
         Ui.Run(Sub()
                    Dim n0 = f.advEstaciones.FindNodeByName("0"), n1 = f.advEstaciones.FindNodeByName("1")
                    If n0 Is Nothing OrElse n1 Is Nothing OrElse n0.Text <> " MMB03_A" OrElse n1.Text <> " MMB03_B" Then
+                       'Como en un arranque sin estaciones: A primero, B después
                        Ui.Ajustes.ClavesEstaciones = ""
+                       EstacionMMB03 = Nothing
+                       f.btnAddEstacion.SubItems.Clear()
                        Ui.AnadirEstacion("MMB03_A", "101")
                        Ui.AnadirEstacion("MMB03_B", "102")
                    End If
