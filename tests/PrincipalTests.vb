@@ -18,7 +18,9 @@ Public Class PrincipalTests
         Dim principalForm = f
         Ui.Run(Sub()
                    principalForm.swOnOff.Value = False
-                   Ui.Clic(principalForm.btnCerrarTodo)
+                   For Each c In principalForm.MdiChildren
+                       c.Close()
+                   Next
                    If desmarcarTodo Then Desmarcar(principalForm.advEstaciones.Nodes)
                End Sub)
         Return indice

@@ -349,8 +349,10 @@ Namespace DevComponents.DotNetBar.Controls
                 g.FillRectangle(b, 0, 0, Width, cap - 2)
             End Using
             g.DrawRectangle(SystemPens.ControlDark, 0, 0, Width - 1, Height - 1)
-            TextRenderer.DrawText(g, Text, New Font(Font, FontStyle.Bold), New Rectangle(0, 0, Width, cap - 2), Color.Black,
-                                  TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+            Using bold As New Font(Font, FontStyle.Bold)
+                TextRenderer.DrawText(g, Text, bold, New Rectangle(0, 0, Width, cap - 2), Color.Black,
+                                      TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+            End Using
         End Sub
 
         ''' <summary>Sends added controls to the inner panel.</summary>

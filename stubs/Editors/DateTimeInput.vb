@@ -55,7 +55,7 @@ Namespace DevComponents.Editors.DateTimeAdv
 
         Public Sub New()
             Size = New Size(140, 22)
-            _Button.Font = New Font(FontFamily.GenericSansSerif, 6.0F)
+            _Button.Font = New Font(Font.FontFamily, 6.0F)
             Controls.Add(_Text)
             Controls.Add(_Button)
             AddHandler ButtonDropDown.Changed, Sub(s, e) _Button.Visible = ButtonDropDown.Visible
