@@ -358,23 +358,7 @@ Public Class frmGraf_Profundidad
 
                     'Recopilamos los datos del Form en 2 variables (TXT y MSM)
                     If Recopilar_Datos_Actuales(recopTXT, recopMSM) Then
-                        ' Encoding.UTF8 writes a byte order mark. False overwrites an existing
-                        ' file. An extension outside the three creates an empty file.
-                        Using writer As New StreamWriter(fichero.FileName, False, System.Text.Encoding.UTF8)
-                            Select Case UCase(Path.GetExtension(fichero.FileName))
-                                Case ".TXT"         '.TXT     Sin codificacion
-                                    writer.WriteLine(recopTXT)
-                                Case ".MSM"         '.MSM     Codificada
-                                    writer.WriteLine(recopMSM)
-                                Case ".CSV"         '.CSV     Excel
-                                    ' Tabs become commas, and each CRLF gets a comma in front. TXT
-                                    ' rows already end with a tab, so every data row ends with two
-                                    ' commas.
-                                    recopTXT = recopTXT.Replace(Chr(9), ",").Replace(Chr(13) & Chr(10), "," & Chr(13) & Chr(10))
-                                    writer.WriteLine(recopTXT)
-                            End Select
-                            writer.Close()
-                        End Using
+                        Escribir_Fichero_Exportado(fichero.FileName, recopTXT, recopMSM)
                         MsgBoxOni("Fichero guardado.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
                     End If
                     Me.Cursor = Cursors.Default

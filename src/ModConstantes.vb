@@ -406,4 +406,24 @@ Module ModConstantes
             Return 0
         End Try
     End Function
+
+    ''' <summary>
+    ''' Writes a chart window's export in the format of the file's extension: .txt as collected, .msm
+    ''' coded, .csv for Excel. Encoding.UTF8 writes a byte order mark, an existing file is overwritten
+    ''' and another extension creates an empty file.
+    ''' </summary>
+    Public Sub Escribir_Fichero_Exportado(Ruta As String, recopTXT As String, recopMSM As String)
+        Using writer As New IO.StreamWriter(Ruta, False, System.Text.Encoding.UTF8)
+            Select Case UCase(IO.Path.GetExtension(Ruta))
+                Case ".TXT"         '.TXT     Sin codificacion
+                    writer.WriteLine(recopTXT)
+                Case ".MSM"         '.MSM     Codificada
+                    writer.WriteLine(recopMSM)
+                Case ".CSV"         '.CSV     Excel
+                    ' Tabs become commas, and each CRLF gets a comma in front. TXT rows already end
+                    ' with a tab, so every data row ends with two commas.
+                    writer.WriteLine(recopTXT.Replace(Chr(9), ",").Replace(Chr(13) & Chr(10), "," & Chr(13) & Chr(10)))
+            End Select
+        End Using
+    End Sub
 End Module

@@ -1,5 +1,4 @@
 Imports DevComponents.DotNetBar
-Imports System.IO
 Imports System.Windows.Forms.DataVisualization.Charting
 
 ''' <summary>
@@ -327,16 +326,7 @@ Public Class frmGraf_XY_Polar
 
             'Recopilamos los datos del Form en 2 variables (TXT y MSM)
             If Recopilar_Datos_Actuales(recopTXT, recopMSM) Then
-                Using writer As New StreamWriter(ruta, False, System.Text.Encoding.UTF8)
-                    Select Case UCase(Path.GetExtension(ruta))
-                        Case ".TXT"         '.TXT     Sin codificacion
-                            writer.WriteLine(recopTXT)
-                        Case ".MSM"         '.MSM     Codificada
-                            writer.WriteLine(recopMSM)
-                        Case ".CSV"         '.CSV     Excel
-                            writer.WriteLine(recopTXT.Replace(Chr(9), ",").Replace(Chr(13) & Chr(10), "," & Chr(13) & Chr(10)))
-                    End Select
-                End Using
+                Escribir_Fichero_Exportado(ruta, recopTXT, recopMSM)
                 MsgBoxOni("Fichero guardado.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
             End If
             Me.Cursor = Cursors.Default
