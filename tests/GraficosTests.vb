@@ -47,34 +47,6 @@ Public Class GraficosTests
         Next
     End Sub
 
-    ''' <summary>The user opens the node's branch and ticks it.</summary>
-    Private Shared Sub Marcar(f As Form1, nombre As String, Optional valor As Boolean = True)
-        Dim n = f.advEstaciones.FindNodeByName(nombre)
-        Assert.True(n IsNot Nothing, nombre)
-        Dim ramas As New List(Of Node)
-        Dim p = n.Parent
-        While p IsNot Nothing
-            ramas.Insert(0, p)
-            p = p.Parent
-        End While
-        For Each r In ramas
-            r.Expand()
-        Next
-        n.Checked = valor
-    End Sub
-
-    ''' <summary>Clicks Update (or Recargar Todo) and waits for its worker thread to finish.</summary>
-    Private Shared Sub Actualizar(f As Form1, Optional recargarTodo As Boolean = False)
-        Ui.Mensajes.Clear()
-        Ui.Run(Sub() CType(If(recargarTodo, f.btnRecargarTodo, f.btnActualizarNuevo), DevComponents.DotNetBar.ButtonX).PerformClick())
-        Dim campo = GetType(Form1).GetField("mvarHiloActualizarEnEjecucion", PRIVADO)
-        Dim fin = Date.Now.AddSeconds(60)
-        Do
-            Ui.Esperar(200)
-        Loop While CBool(Ui.Run(Function() campo.GetValue(f))) And Date.Now < fin
-        Ui.Esperar(300)
-    End Sub
-
     Private Shared Function Ventana(Of T As Form)(f As Form1, titulo As String) As T
         Return Ui.Run(Function() f.MdiChildren.OfType(Of T).FirstOrDefault(Function(v) v.Text = titulo))
     End Function
@@ -107,7 +79,7 @@ Public Class GraficosTests
     Public Sub Job06_ArbolEstacion_CapaMarcaCanales_YMarcarOperaciones()
         Dim f = Principal()
         Ui.Run(Sub()
-                   Marcar(f, "0_ADCP_2.50")
+                   Ui.Marcar(f, "0_ADCP_2.50")
                    Dim vel = f.advEstaciones.FindNodeByName("0_ADCP_2.50_vel")
                    Assert.True(vel.Checked)
                    Assert.True(f.advEstaciones.FindNodeByName("0_ADCP_2.50_dir").Checked)
@@ -122,7 +94,7 @@ Public Class GraficosTests
                    f.chkMarcarOperaciones.Checked = False
                    Assert.All(vel.Nodes.Cast(Of Node), Sub(h) Assert.False(h.Checked))
 
-                   Marcar(f, "0_ADCP_2.50", False)
+                   Ui.Marcar(f, "0_ADCP_2.50", False)
                    Assert.False(vel.Checked)
                    Assert.False(CType(lstTreeViewPropiedades("0_ADCP_2.50_vel"), Boolean())(0))
                End Sub)
@@ -132,14 +104,14 @@ Public Class GraficosTests
     Public Sub Job07_Actualizar_SeriesPorProfundidad_Polar_Perfil_Estadisticos_Comparativa()
         Dim f = Principal()
         Ui.Run(Sub()
-                   Marcar(f, "0_ADCP_2.50_vel")
-                   Marcar(f, "0_ADCP_7.00_vel")
-                   Marcar(f, "0_ADCP_2.50_dir")
-                   Marcar(f, "0_CTD_Instantaneas")
-                   Marcar(f, "-1_OLAS_0_alt3")
-                   Marcar(f, "-1_ADCP_2.50_vel")
+                   Ui.Marcar(f, "0_ADCP_2.50_vel")
+                   Ui.Marcar(f, "0_ADCP_7.00_vel")
+                   Ui.Marcar(f, "0_ADCP_2.50_dir")
+                   Ui.Marcar(f, "0_CTD_Instantaneas")
+                   Ui.Marcar(f, "-1_OLAS_0_alt3")
+                   Ui.Marcar(f, "-1_ADCP_2.50_vel")
                End Sub)
-        Actualizar(f)
+        Ui.Actualizar(f)
         Assert.Empty(Ui.Mensajes)
 
         Ui.Run(Sub()
@@ -189,15 +161,15 @@ Public Class GraficosTests
                End Sub)
 
         'Desmarcar una capa quita su serie y deja la otra
-        Ui.Run(Sub() Marcar(f, "0_ADCP_7.00_vel", False))
-        Actualizar(f)
+        Ui.Run(Sub() Ui.Marcar(f, "0_ADCP_7.00_vel", False))
+        Ui.Actualizar(f)
         Ui.Run(Sub() Assert.Equal({"Prof. = 2.50 m."}, Ventana(Of frmGraf_XY_Polar)(f, " MMB03_A -  Sensor ADCP:  Velocidad").Chart1.Series.Cast(Of Series).Select(Function(s) s.Name).ToArray()))
     End Sub
 
     <Fact>
     Public Sub Job07_NadaMarcado_Aviso()
         Dim f = Principal()
-        Actualizar(f)
+        Ui.Actualizar(f)
         Assert.Contains("No ha seleccionado nada para graficar.", Ui.Mensajes)
         Assert.Empty(Ui.Run(Function() f.MdiChildren))
     End Sub
@@ -207,11 +179,11 @@ Public Class GraficosTests
         Dim f = Principal()
         Ui.Run(Sub()
                    f.chkCTD_9graficas.Checked = True
-                   Marcar(f, "0_CTD_1.00_temp")
-                   Marcar(f, "0_CTD_5.00_temp")
-                   Marcar(f, "0_ADCP_2.50_vel")
+                   Ui.Marcar(f, "0_CTD_1.00_temp")
+                   Ui.Marcar(f, "0_CTD_5.00_temp")
+                   Ui.Marcar(f, "0_ADCP_2.50_vel")
                End Sub)
-        Actualizar(f, True)
+        Ui.Actualizar(f, True)
         Ui.Run(Sub()
                    'Menú de áreas de un CTD multigráfico: ampliar una y volver a "Todos"
                    Dim ctd = Ventana(Of frmGraf_XY_Polar)(f, " MMB03_A -  Sensor CTD:  Temperatura")
@@ -270,10 +242,10 @@ Public Class GraficosTests
     Public Sub Job11_ImportarMsmExportado_MismaGrafica()
         Dim f = Principal()
         Ui.Run(Sub()
-                   Marcar(f, "0_ADCP_2.50_vel")
-                   Marcar(f, "0_ADCP_7.00_vel")
+                   Ui.Marcar(f, "0_ADCP_2.50_vel")
+                   Ui.Marcar(f, "0_ADCP_7.00_vel")
                End Sub)
-        Actualizar(f)
+        Ui.Actualizar(f)
         Dim ruta = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_importar.msm")
         IO.File.Delete(ruta)
         Dim origen = Ventana(Of frmGraf_XY_Polar)(f, " MMB03_A -  Sensor ADCP:  Velocidad")

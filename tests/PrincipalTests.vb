@@ -50,37 +50,9 @@ Public Class PrincipalTests
                       End Function)
     End Function
 
-    ''' <summary>Expands the parents (as the user does to reach a node) and checks the nodes.</summary>
-    Private Shared Sub Marcar(f As Form1, ParamArray nombres() As String)
-        For Each nombre In nombres
-            Dim n = f.advEstaciones.FindNodeByName(nombre)
-            Assert.NotNull(n)
-            Dim cadena As New List(Of DevComponents.AdvTree.Node)
-            Dim p = n.Parent
-            While p IsNot Nothing
-                cadena.Insert(0, p)
-                p = p.Parent
-            End While
-            For Each padre In cadena
-                padre.Expand()
-            Next
-            n.Checked = True
-        Next
-    End Sub
-
     Private Shared Function Graficos(f As Form1) As List(Of Form)
         Return Ui.Run(Function() f.MdiChildren.Where(Function(c) TypeOf c Is frmGraf_XY_Polar OrElse TypeOf c Is frmGraf_Profundidad).ToList())
     End Function
-
-    ''' <summary>Update (btnActualizarNuevo) and wait until its thread has drawn.</summary>
-    Private Shared Sub Actualizar(f As Form1)
-        Ui.Run(Sub() f.btnActualizarNuevo.PerformClick())
-        Dim fin = Date.Now.AddSeconds(30)
-        Do
-            Ui.Esperar(300)
-        Loop Until Ui.Run(Function() f.lblReady.Text = "Listo" AndAlso f.btnActualizarNuevo.Enabled AndAlso f.Cursor = Cursors.Default) AndAlso Graficos(f).Count > 0 OrElse Date.Now > fin
-        Ui.Esperar(500)
-    End Sub
 
     ''' <summary>Answers the next Open/Save file dialog as a user does: types the file name and presses its
     ''' button (again on the next ticks while the dialog stays open).</summary>
@@ -146,9 +118,9 @@ Public Class PrincipalTests
                    f.sldHoras.Value = 6
                    Assert.Equal("6 horas.", f.lblUltimasHoras.Text)
                    Assert.False(f.btnFechaIni.Enabled)
-                   Marcar(f, i & "_OLAS_0_alt3")
+                   Ui.Marcar(f, i & "_OLAS_0_alt3")
                End Sub)
-        Actualizar(f)
+        Ui.Actualizar(f)
         Ui.Run(Sub()
                    Assert.Equal(6, CInt((f.dtiFechaFin.Value - f.dtiFechaIni.Value).TotalHours))
                    Assert.True(Math.Abs((f.dtiFechaFin.Value - Now).TotalMinutes) < 2)
@@ -164,7 +136,7 @@ Public Class PrincipalTests
         Dim i = Principal(f)
         Ui.Run(Sub()
                    f.sldHoras.Value = 6
-                   Marcar(f, i & "_METEO_0_tempaire")
+                   Ui.Marcar(f, i & "_METEO_0_tempaire")
                    f.swOnOff.Value = True
                    Assert.True(f.tmrRecargar.Enabled)
                    Assert.True(f.nudMuestreo.Enabled)
@@ -195,9 +167,10 @@ Public Class PrincipalTests
         Dim i = Principal(f)
         Ui.Run(Sub()
                    f.sldHoras.Value = 6
-                   Marcar(f, i & "_OLAS_0_alt3", i & "_METEO_0_dirviento")
+                   Ui.Marcar(f, i & "_OLAS_0_alt3")
+                   Ui.Marcar(f, i & "_METEO_0_dirviento")
                End Sub)
-        Actualizar(f)
+        Ui.Actualizar(f)
         Dim ventanas = Graficos(f)
         Assert.Equal(2, ventanas.Count)
         Ui.Run(Sub()
@@ -243,7 +216,7 @@ Public Class PrincipalTests
         Dim ini = New Date(2026, 3, 2, 8, 15, 0)
         Dim fin = New Date(2026, 3, 9, 17, 45, 0)
         Ui.Run(Sub()
-                   Marcar(f, i & "_OLAS_0_alt3")
+                   Ui.Marcar(f, i & "_OLAS_0_alt3")
                    f.sldHoras.Value = 12
                    f.dtiFechaIni.Value = ini
                    f.dtiFechaFin.Value = fin
@@ -296,9 +269,9 @@ Public Class PrincipalTests
         Dim ini = New Date(2026, 5, 4, 10, 20, 0)
         Ui.Run(Sub()
                    f.sldHoras.Value = 6
-                   Marcar(f, i & "_METEO_0_dirviento")
+                   Ui.Marcar(f, i & "_METEO_0_dirviento")
                End Sub)
-        Actualizar(f)
+        Ui.Actualizar(f)
         Dim titulo = Graficos(f).Single().Text
         Ui.Run(Sub()
                    f.sldHoras.Value = 0
@@ -335,7 +308,7 @@ Public Class PrincipalTests
                    f.sldHoras.Value = 0
                    f.dtiFechaIni.Value = hora.AddHours(-10)
                    f.dtiFechaFin.Value = hora
-                   Marcar(f, i & "_OLAS")
+                   Ui.Marcar(f, i & "_OLAS")
                End Sub)
         ' btnExportarBBDD asks for the file name and then calls Recopilar_Datos_BBDD with it.
         Dim recopilar = GetType(Form1).GetMethod("Recopilar_Datos_BBDD", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)

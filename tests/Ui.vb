@@ -104,6 +104,34 @@ Friend NotInheritable Class Ui
         dlg.Close()
     End Sub
 
+    ''' <summary>The user opens the node's branch in Form1's station tree and ticks (or unticks) it.</summary>
+    Public Shared Sub Marcar(f As MivaTia.Form1, nombre As String, Optional valor As Boolean = True)
+        Dim n = f.advEstaciones.FindNodeByName(nombre)
+        Assert.True(n IsNot Nothing, nombre)
+        Dim ramas As New List(Of DevComponents.AdvTree.Node)
+        Dim p = n.Parent
+        While p IsNot Nothing
+            ramas.Insert(0, p)
+            p = p.Parent
+        End While
+        For Each r In ramas
+            r.Expand()
+        Next
+        n.Checked = valor
+    End Sub
+
+    ''' <summary>Clicks Update (or Recargar Todo) and waits for its worker thread to finish.</summary>
+    Public Shared Sub Actualizar(f As MivaTia.Form1, Optional recargarTodo As Boolean = False)
+        Mensajes.Clear()
+        Run(Sub() CType(If(recargarTodo, f.btnRecargarTodo, f.btnActualizarNuevo), DevComponents.DotNetBar.ButtonX).PerformClick())
+        Dim campo = GetType(MivaTia.Form1).GetField("mvarHiloActualizarEnEjecucion", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Dim fin = Date.Now.AddSeconds(60)
+        Do
+            Esperar(200)
+        Loop While CBool(Run(Function() campo.GetValue(f))) And Date.Now < fin
+        Esperar(300)
+    End Sub
+
     Private Shared Sub Iniciar()
         If _hilo IsNot Nothing Then Return
         Dim listo As New ManualResetEvent(False)
