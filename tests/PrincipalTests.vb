@@ -37,6 +37,8 @@ Public Class PrincipalTests
     Private Shared Function Reiniciar(ByRef f As Form1) As Integer
         Dim anterior = f
         Ui.Run(Sub() anterior.Close())
+        ' A new start reads the user settings file that the closing wrote.
+        Ui.Run(Sub() Ui.Ajustes.Reload())
         Return Principal(f, False)
     End Function
 
@@ -262,38 +264,47 @@ Public Class PrincipalTests
     Public Sub Job13_SeleccionFechasYVentanas_VuelvenTrasReiniciar()
         Dim f As Form1 = Nothing
         Principal(f)
-        ' Known start: only MMB03_A saved, so it is station 0 after the restart.
-        Ui.Run(Sub() Ui.Ajustes.ClavesEstaciones = "MMB03_A" & vbTab & "101")
+        ' Known start: only MMB03_A saved, so it is station 0 after the restart, and no window layout.
+        Ui.Run(Sub()
+                   Ui.Ajustes.ClavesEstaciones = "MMB03_A" & vbTab & "101"
+                   lstFormsPropiedades.Clear()
+               End Sub)
         Dim i = Reiniciar(f)
         Assert.Equal(0, i)
         Dim ini = New Date(2026, 5, 4, 10, 20, 0)
-        Ui.Run(Sub()
-                   f.sldHoras.Value = 6
-                   Ui.Marcar(f, i & "_METEO_0_dirviento")
-               End Sub)
-        Ui.Actualizar(f)
-        Dim titulo = Graficos(f).Single().Text
-        Ui.Run(Sub()
-                   f.sldHoras.Value = 0
-                   f.dtiFechaIni.Value = ini
-                   f.dtiFechaFin.Value = ini.AddDays(3)
-                   f.nudMuestreo.Value = 25
-                   Ui.Clic(f.btnOrdenarCascada)
-               End Sub)
-        Dim anterior = f
-        Assert.Equal(i, Reiniciar(f))
-        Assert.NotSame(anterior, f)
-        Dim g = f
-        Assert.Equal(1, Ui.Run(Function() EstacionMMB03.Length))
-        Ui.Run(Sub()
-                   Assert.True(g.advEstaciones.FindNodeByName(i & "_METEO_0_dirviento").Checked)
-                   Assert.Equal(ini, g.dtiFechaIni.Value)
-                   Assert.Equal(Texto(ini.AddDays(3)), g.btnFechaFin.Text)
-                   Assert.Equal(25, g.nudMuestreo.Value)
-                   Assert.Equal(25 * 60 * 1000, g.tmrRecargar.Interval)
-                   Assert.Contains("MMB03_A", Ui.Ajustes.ClavesEstaciones)
-                   Assert.Contains(titulo, Ui.Ajustes.ConfigFormsMDI)
-               End Sub)
+        Ui.Run(Sub() Ui.Marcar(f, i & "_METEO_0_dirviento"))
+        ' Twice: the chart titles begin with a space, and the settings file must give it back.
+        For vez = 1 To 2
+            Dim g = f
+            Ui.Run(Sub() g.sldHoras.Value = 6)
+            Ui.Actualizar(g)
+            Dim ventana = Graficos(g).Single()
+            Assert.StartsWith(" ", ventana.Text)
+            ' The second time the window opens where the cascade of the first left it.
+            If vez = 2 Then Assert.Equal(New Point(5, 5), ventana.Location)
+            Ui.Run(Sub()
+                       g.sldHoras.Value = 0
+                       g.dtiFechaIni.Value = ini
+                       g.dtiFechaFin.Value = ini.AddDays(3)
+                       g.nudMuestreo.Value = 25
+                       Ui.Clic(g.btnOrdenarCascada)
+                   End Sub)
+            Ui.Mensajes.Clear()
+            Assert.Equal(i, Reiniciar(f))
+            Assert.NotSame(g, f)
+            Assert.Empty(Ui.Mensajes)
+            g = f
+            Assert.Equal(1, Ui.Run(Function() EstacionMMB03.Length))
+            Ui.Run(Sub()
+                       Assert.True(g.advEstaciones.FindNodeByName(i & "_METEO_0_dirviento").Checked)
+                       Assert.Equal(ini, g.dtiFechaIni.Value)
+                       Assert.Equal(Texto(ini.AddDays(3)), g.btnFechaFin.Text)
+                       Assert.Equal(25, g.nudMuestreo.Value)
+                       Assert.Equal(25 * 60 * 1000, g.tmrRecargar.Interval)
+                       Assert.Contains("MMB03_A", Ui.Ajustes.ClavesEstaciones)
+                       Assert.StartsWith(ventana.Text, Ui.Ajustes.ConfigFormsMDI)
+                   End Sub)
+        Next
     End Sub
 
     <Fact>

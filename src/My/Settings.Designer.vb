@@ -68,9 +68,11 @@ Namespace My
             End Set
         End Property
         
+        'Binary: stored as text, the value is read back trimmed and the first window title loses its leading space.
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute(""),  _
+         Global.System.Configuration.SettingsSerializeAsAttribute(Global.System.Configuration.SettingsSerializeAs.Binary)>  _
         Public Property ConfigFormsMDI() As String
             Get
                 Return CType(Me("ConfigFormsMDI"),String)

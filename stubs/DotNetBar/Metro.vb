@@ -82,6 +82,19 @@ Namespace DevComponents.DotNetBar.Metro
             End Set
         End Property
 
+        ''' <summary>Text as the program set it; WinForms itself, which draws the caption (an MDI child's too),
+        ''' reads TitleText when that is set.</summary>
+        Public Overrides Property Text As String
+            <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
+            Get
+                If _titleText <> "" AndAlso New Diagnostics.StackFrame(1).GetMethod().Module.Assembly Is GetType(Form).Assembly Then Return _titleText
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                MyBase.Text = value
+            End Set
+        End Property
+
         Public Property BottomLeftCornerSize As Integer
         Public Property BottomRightCornerSize As Integer
         Public Property TopLeftCornerSize As Integer
