@@ -21,7 +21,7 @@ Module ModComandosSQL
 #End Region
 
 #Region "Funciones/Metodos"
-    Public Function EjecutarInstruccionSQL(ByVal OrdenSQL As String, Optional ByVal TextoError As String = "") As Boolean
+    Public Function EjecutarInstruccionSQL(ByVal OrdenSQL As String, Optional ByRef TextoError As String = "") As Boolean
         Dim conexionSQL As New MySql.Data.MySqlClient.MySqlConnection(RUTA)
         Try
             conexionSQL.Open()
@@ -42,7 +42,7 @@ Module ModComandosSQL
         End Try
     End Function
 
-    Public Function EjecutarInstruccionSQL_ConConexionAbiertaPreviamente(ByVal OrdenSQL As String, ByVal ConexionSQL As MySqlConnection, Optional ByVal TextoError As String = "") As Boolean
+    Public Function EjecutarInstruccionSQL_ConConexionAbiertaPreviamente(ByVal OrdenSQL As String, ByVal ConexionSQL As MySqlConnection, Optional ByRef TextoError As String = "") As Boolean
         Try
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, ConexionSQL)
             comando1.CommandTimeout = TIEMPO_ESPERA
@@ -161,15 +161,16 @@ Module ModComandosSQL
             Dim myTrans As MySqlTransaction = conexionSQL.BeginTransaction()
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, conexionSQL)
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha1").Value = CStr(DateAndTime.Day(fecha_inicial)) & "/" & CStr(DateAndTime.Month(fecha_inicial)) & "/" & CStr(DateAndTime.Year(fecha_inicial))
+            comando1.Parameters("@fecha1").Value = fecha_inicial
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha2").Value = CStr(DateAndTime.Day(fecha_final)) & "/" & CStr(DateAndTime.Month(fecha_final)) & "/" & CStr(DateAndTime.Year(fecha_final))
+            comando1.Parameters("@fecha2").Value = fecha_final
             comando1.CommandTimeout = 0
             comando1.ExecuteNonQuery()
             myTrans.Commit()
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()
             Return True
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(Err.Description, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return False
         End Try
@@ -182,14 +183,15 @@ Module ModComandosSQL
             conexionSQL.Open()
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, conexionSQL)
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha1").Value = CStr(DateAndTime.Day(fecha_inicial)) & "/" & CStr(DateAndTime.Month(fecha_inicial)) & "/" & CStr(DateAndTime.Year(fecha_inicial))
+            comando1.Parameters("@fecha1").Value = fecha_inicial
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha2").Value = CStr(DateAndTime.Day(fecha_final)) & "/" & CStr(DateAndTime.Month(fecha_final)) & "/" & CStr(DateAndTime.Year(fecha_final))
+            comando1.Parameters("@fecha2").Value = fecha_final
             comando1.CommandTimeout = TIEMPO_ESPERA
             comando1.ExecuteNonQuery()
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()
             Return True
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(Err.Description, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return False
         End Try
@@ -201,9 +203,9 @@ Module ModComandosSQL
             conexionSQL.Open()
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, conexionSQL)
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha1").Value = CStr(DateAndTime.Day(fecha_inicial)) & "/" & CStr(DateAndTime.Month(fecha_inicial)) & "/" & CStr(DateAndTime.Year(fecha_inicial))
+            comando1.Parameters("@fecha1").Value = fecha_inicial
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha2").Value = CStr(DateAndTime.Day(fecha_final)) & "/" & CStr(DateAndTime.Month(fecha_final)) & "/" & CStr(DateAndTime.Year(fecha_final))
+            comando1.Parameters("@fecha2").Value = fecha_final
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@parametro1", MySqlDbType.String))
             comando1.Parameters("@parametro1").Value = parametro3
             comando1.CommandTimeout = TIEMPO_ESPERA
@@ -211,6 +213,7 @@ Module ModComandosSQL
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()
             Return True
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(Err.Description, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return False
         End Try
@@ -222,9 +225,9 @@ Module ModComandosSQL
             conexionSQL.Open()
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, conexionSQL)
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha1").Value = CStr(DateAndTime.Day(fecha_inicial)) & "/" & CStr(DateAndTime.Month(fecha_inicial)) & "/" & CStr(DateAndTime.Year(fecha_inicial))
+            comando1.Parameters("@fecha1").Value = fecha_inicial
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha2").Value = CStr(DateAndTime.Day(fecha_final)) & "/" & CStr(DateAndTime.Month(fecha_final)) & "/" & CStr(DateAndTime.Year(fecha_final))
+            comando1.Parameters("@fecha2").Value = fecha_final
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@parametro1", MySqlDbType.Double))
             comando1.Parameters("@parametro1").Value = parametro1
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@parametro2", MySqlDbType.Double))
@@ -234,6 +237,7 @@ Module ModComandosSQL
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()
             Return True
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(Err.Description, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return False
         End Try
@@ -245,9 +249,9 @@ Module ModComandosSQL
             conexionSQL.Open()
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, conexionSQL)
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha1").Value = CStr(DateAndTime.Day(fecha_inicial)) & "/" & CStr(DateAndTime.Month(fecha_inicial)) & "/" & CStr(DateAndTime.Year(fecha_inicial))
+            comando1.Parameters("@fecha1").Value = fecha_inicial
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando1.Parameters("@fecha2").Value = CStr(DateAndTime.Day(fecha_final)) & "/" & CStr(DateAndTime.Month(fecha_final)) & "/" & CStr(DateAndTime.Year(fecha_final))
+            comando1.Parameters("@fecha2").Value = fecha_final
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@parametro1", MySqlDbType.Double))
             comando1.Parameters("@parametro1").Value = parametro1
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@parametro2", MySqlDbType.Double))
@@ -259,6 +263,7 @@ Module ModComandosSQL
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()
             Return True
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(Err.Description, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return False
         End Try
@@ -269,7 +274,7 @@ Module ModComandosSQL
         Try
             conexionSQL = New MySql.Data.MySqlClient.MySqlConnection(RUTA)
             conexionSQL.Open()
-            sConsultaSQL = "INSERT INTO IMAGENES (idMMB03, fechaIMAGEN, horaIMAGEN, dataIMAGEN_01, dataIMAGEN_02, dataIMAGEN_03, dataIMAGEN_04, usuarioIMAGEN) VALUES (" & IdMMB03 & ", '" & CStr(Now.Date) & "', '" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & ":" & CStr(Now.Second) & "', @parametro1, @parametro2, @parametro3, @parametro4, 'usuario_demo')"
+            sConsultaSQL = "INSERT INTO IMAGENES (idMMB03, fechaIMAGEN, horaIMAGEN, dataIMAGEN_01, dataIMAGEN_02, dataIMAGEN_03, dataIMAGEN_04, usuarioIMAGEN) VALUES (" & IdMMB03 & ", '" & Format(Now, "yyyy-MM-dd") & "', '" & CStr(Now.Hour) & ":" & CStr(Now.Minute) & ":" & CStr(Now.Second) & "', @parametro1, @parametro2, @parametro3, @parametro4, 'usuario_demo')"
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand
             Try
                 cmd.CommandText = sConsultaSQL
@@ -306,15 +311,18 @@ Module ModComandosSQL
 
     Public Sub vaciar_tabla_aux(ByVal nombre_tabla As String)
         Dim consulta As String = ""
+        Dim conexion_local As MySqlConnection = Nothing
         Try
             consulta = "DELETE FROM " & nombre_tabla
-            Dim conexion_local As New MySqlConnection(RUTA)
+            conexion_local = New MySqlConnection(RUTA)
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(consulta, conexion_local)
             cmd.CommandTimeout = TIEMPO_ESPERA
             conexion_local.Open()
             cmd.ExecuteNonQuery()
             conexion_local.Close()
         Catch ex As Exception
+            If Not IsNothing(conexion_local) Then conexion_local.Close()
+            MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
         End Try
     End Sub
 
@@ -335,6 +343,7 @@ Module ModComandosSQL
             reader.Close()
             conexionSQL.Close()
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(Err.Description, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return False
         End Try
@@ -388,11 +397,12 @@ Module ModComandosSQL
     End Sub
 
     Public Sub Rellenar_Combo_ConConsulta(ByVal consulta As String, ByRef comboIn As ComboBox)
+        Dim conexionSQL As MySql.Data.MySqlClient.MySqlConnection = Nothing
         Try
             If comboIn.Items.Count > 0 Then
                 comboIn.Items.Clear()
             End If
-            Dim conexionSQL As New MySql.Data.MySqlClient.MySqlConnection(RUTA)
+            conexionSQL = New MySql.Data.MySqlClient.MySqlConnection(RUTA)
             Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(consulta, conexionSQL)
             conexionSQL.Open()
             Dim reader As MySqlDataReader
@@ -407,6 +417,7 @@ Module ModComandosSQL
             reader.Close()
             conexionSQL.Close()
         Catch ex As Exception
+            If Not IsNothing(conexionSQL) Then conexionSQL.Close()
             MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
         End Try
     End Sub
@@ -546,6 +557,7 @@ Module ModComandosSQL
             ConsultaString = "INSERT INTO ztbl_tmp_mini_local (ddtt) " & ConsultaString
             Return ConsultaString
         Catch ex As Exception
+            Throw
         End Try
     End Function
 #End Region

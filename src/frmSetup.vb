@@ -52,7 +52,7 @@ Public Class frmSetup
             End If
 
 
-            If ProbarConexionConBD("Database=" & txtBD.Text & ";Server=" & txtServidor.Text & ";Uid=" & txtUsuario.Text & ";Pwd=" & txtPass.Text & ";persist security info=True;charset=utf8;SslMode=None;") = True Then
+            If ProbarConexionConBD("Database=" & txtBD.Text & ";Server=" & txtServidor.Text & ";Uid=" & txtUsuario.Text & ";Pwd=" & txtPass.Text & ";persist security info=True;charset=utf8;SslMode=Preferred;") = True Then
 
                 ConexionBBDD_OK_AbrirFrmPrincipal()
 
@@ -79,7 +79,7 @@ Public Class frmSetup
     Private Sub ConexionBBDD_OK_AbrirFrmPrincipal()
         Try
 
-            Dim mvarRuta As String = "Database=" & txtBD.Text & ";Server=" & txtServidor.Text & ";Uid=" & txtUsuario.Text & ";Pwd=" & txtPass.Text & ";persist security info=True;charset=utf8;SslMode=None;"
+            Dim mvarRuta As String = "Database=" & txtBD.Text & ";Server=" & txtServidor.Text & ";Uid=" & txtUsuario.Text & ";Pwd=" & txtPass.Text & ";persist security info=True;charset=utf8;SslMode=Preferred;"
 
             RUTA = mvarRuta
 
@@ -115,7 +115,7 @@ Public Class frmSetup
             ' Only index 0 (MySQL) is tested; any other selection is reported as no access.
             If cmbTiposBaseDatos.SelectedIndex = 0 Then
                 'Si es MySql
-                If ProbarConexionConBD("Database=" & txtBD.Text & ";Server=" & txtServidor.Text & ";Uid=" & txtUsuario.Text & ";Pwd=" & txtPass.Text & ";persist security info=True;charset=utf8;SslMode=None;") Then
+                If ProbarConexionConBD("Database=" & txtBD.Text & ";Server=" & txtServidor.Text & ";Uid=" & txtUsuario.Text & ";Pwd=" & txtPass.Text & ";persist security info=True;charset=utf8;SslMode=Preferred;") Then
                     btnConexionOK.Visible = True
                     mvarConexionEstablecidaConBBDD = True
 

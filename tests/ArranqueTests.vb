@@ -79,6 +79,7 @@ Public Class ArranqueTests
                    Assert.Contains("Database=", Ui.Ajustes.CadenaConexion)
                    Assert.True(ProbarConexionConBD(Ui.Formularios.frmSetup.LeerCadenaConexion_Settings()))
                    Assert.Equal(Ui.Formularios.frmSetup.LeerCadenaConexion_Settings(), ModComandosSQL.RUTA)
+                   Assert.NotEqual(MySql.Data.MySqlClient.MySqlSslMode.Disabled, New MySql.Data.MySqlClient.MySqlConnectionStringBuilder(ModComandosSQL.RUTA).SslMode)
 
                    dlg = Ui.Formularios.frmSetup
                    dlg.Show()
