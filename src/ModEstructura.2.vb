@@ -113,6 +113,8 @@ Partial Module ModEstructura
                     End Select
 
                     dtDatosOut.Rows.Clear()
+                    ' Each series starts from the requested date; only its own cache moves it on.
+                    FechaIniOriginal = FechaIni
                     If RecargaCompleta Then
                         Target_Item.Inicializar()
                     Else

@@ -293,6 +293,8 @@ Partial Module ModEstructura
                         SubConsulta = SubConsulta & " profundidadADCP = " & VProfundidades(i).ToString.Replace(",", ".") & " OR"
                     End If
                 Next
+                ' With no depth flagged the group holds FALSE, so the query is valid and selects none.
+                If SubConsulta = "(" Then SubConsulta = "( FALSE"
 
                 ' The trailing " OR" meets the closing parenthesis and is removed. For example, "(
                 ' profundidadADCP = 2.5 OR profundidadADCP = 7)" is followed by " AND ", ready to

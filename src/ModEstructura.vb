@@ -229,10 +229,10 @@ Partial Module ModEstructura
 
             ElseIf CTE_SENSOR = CTE_SENSORES.OLAS Then
                 'para las olas solo es necesario 1 nivel que es la propia MMB03
-                SQL_PROFUNDIDADES = "Select DISTINCT idMMB03 As Altura FROM OLAS_datos WHERE idMMB03 = '" & MMB03_ID & "'"
+                SQL_PROFUNDIDADES = "Select DISTINCT 0.00 As Altura FROM OLAS_datos WHERE idMMB03 = '" & MMB03_ID & "'"
             ElseIf CTE_SENSOR = CTE_SENSORES.METEO Then
                 'para meteo solo es necesario 1 nivel que es la propia MMB03
-                SQL_PROFUNDIDADES = "Select DISTINCT idMMB03 As Altura FROM METEO_datos WHERE idMMB03 = '" & MMB03_ID & "'"
+                SQL_PROFUNDIDADES = "Select DISTINCT 0.00 As Altura FROM METEO_datos WHERE idMMB03 = '" & MMB03_ID & "'"
             Else
                 Return False
             End If

@@ -175,6 +175,31 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
+    Public Sub Job07_CargaParcial_CapaNuevaConTodoElRango_YOlasConservadas()
+        Principal()
+        Ui.Run(Sub()
+                   Dim i = EstacionMMB03(0).IndexOf(101), ini = Now.AddHours(-80), fin = Now
+                   Actualizar_Datos_Sensor_EntreFechas_PorEstacion(101, CTE_SENSORES.ADCP, Nothing, ini, fin, True)
+                   'Rango adelantado: una capa nueva, vacía, tras otra ya cargada recibe todo el rango como ella
+                   EstacionMMB03(i).lstSensores(CTE_SENSORES.ADCP).Remove(7D)
+                   EstacionMMB03(i).Actualizar_Capas()
+                   Actualizar_Datos_Sensor_EntreFechas_PorEstacion(101, CTE_SENSORES.ADCP, Nothing, fin.AddHours(-48), fin, False)
+                   Dim capas = EstacionMMB03(i).lstSensores(CTE_SENSORES.ADCP)
+                   Assert.Equal(CType(capas(2.5D), NuevaCapa_ADCP).FechaHora, CType(capas(7D), NuevaCapa_ADCP).FechaHora)
+                   'La capa única de olas conserva sus datos al actualizar las capas
+                   Actualizar_Datos_Sensor_EntreFechas_PorEstacion(101, CTE_SENSORES.OLAS, Nothing, ini, fin, True)
+                   EstacionMMB03(i).Actualizar_Capas()
+                   Assert.Equal(72, CType(EstacionMMB03(i).lstSensores(CTE_SENSORES.OLAS)(0D), NuevaCapa_OLAS).FechaHora.Length)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProfundidadesADCP_NingunaMarcada_ConsultaValida()
+        Ui.BaseDatos()
+        Assert.True(Ui.Run(Function() ObtenerTabla("SELECT * FROM ADCP_datos WHERE " & Generar_Consulta_Profundidades_ADCP(103) & " idMMB03 = 103", Nothing, New DataTable)))
+    End Sub
+
+    <Fact>
     Public Sub Job10_HerramientasVentana_Tipo_Areas_Tabla_Puntos_Exportar()
         Dim f = Principal()
         Ui.Run(Sub()

@@ -13,11 +13,13 @@ INSERT INTO MMB03_config (idMMB03c, aliasMMB03c) VALUES (101, 'MMB03_A'), (102, 
 
 -- ADCP: A has 1 fine + 1 coarse cell, both checked: depths 1+0.5+1*1 = 2.50 and 1+2+1*4 = 7.00.
 --       B has 2 fine + 2 coarse cells (4.00, 6.00, 9.00, 14.00), only 6.00 and 9.00 checked ('0110').
+--       103 (no station, no data) has its two cells unchecked ('00').
 INSERT INTO ADCP_config (idMMB03, Vel_Unidades, Dir_Unidades, VelZ_Unidades, Ampl_Unidades, Corr_Unidades,
   PlanFino_Calado, PlanFino_Blanking, PlanFino_CellSize, PlanFino_NumCapas,
   PlanGrueso_Calado, PlanGrueso_Blanking, PlanGrueso_CellSize, PlanGrueso_NumCapas, chkADCPs) VALUES
  (101, 'cm/s', 'º', 'cm/s', 'counts', '%', 1, 0.5, 1, 1, 1, 2, 4, 1, '11'),
- (102, 'cm/s', 'º', 'cm/s', 'counts', '%', 1, 1, 2, 2, 1, 3, 5, 2, '0110');
+ (102, 'cm/s', 'º', 'cm/s', 'counts', '%', 1, 1, 2, 2, 1, 3, 5, 2, '0110'),
+ (103, 'cm/s', 'º', 'cm/s', 'counts', '%', 1, 0.5, 1, 1, 1, 2, 4, 1, '00');
 
 -- CTD: A's older row (1;5) is superseded by 1;5;10;20 (probes idCTD 0..3); B has 2;6,5;12 (idCTD 0..2).
 INSERT INTO CTD_config (idMMB03, profCTDs_info, Temp_Unidades, Conduc_Unidades, ConducEsp_Unidades,
