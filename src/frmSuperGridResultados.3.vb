@@ -106,7 +106,7 @@ Partial Public Class frmSuperGridResultados
     Private Sub CargarDatos_DesdeBBDD()
         Try
             'Comprobar carga de estaciones>
-            If (IsNothing(EstacionMMB03)) OrElse (EstacionMMB03.Count = 0) Then MsgBoxOni("No hay estaciones cargadas.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkCancel, "")
+            If (IsNothing(EstacionMMB03)) OrElse (EstacionMMB03.Count = 0) Then MsgBoxOni("No hay estaciones cargadas.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkCancel, "") : Exit Sub
             'Comprobar carga de estaciones en SuperGrid>
             If (btnEstaciones.Text = "") Then Exit Sub
             'Obtener parámetros necesarios para la recuperación de datos desde la BBDD (Fechas y mes)>
@@ -122,10 +122,10 @@ Partial Public Class frmSuperGridResultados
                 mvarAbiertoPorPrimeraVez = False
                 mvarFechaIniAnterior = mvarFechaIni
                 mvarFechaFinAnterior = mvarFechaFin
-                ' The last fetched end is taken before auto-update may replace the end with Now.
-                mvarUltimaFecha = mvarFechaFin
                 'si está activa la actualización automática, opto por coger la fecha actual como fecha final.
                 If swOnOff.Value = True Then mvarFechaFin = Now
+                ' The last fetched end is taken after auto-update may replace the end with Now.
+                mvarUltimaFecha = mvarFechaFin
             Else
                 'Si ya se ha consultado anteriormente, es decir, el form ya está cargado,o bien es la misma estación y la misma campaña, o no.
                 If mvarIdMMB03_Anterior = mvarIdMMB03 Then
@@ -206,12 +206,14 @@ Partial Public Class frmSuperGridResultados
                 Me.Cursor = Cursors.Default
             End If
             ' The remembered range shrinks only on a side that was trimmed. A widened side keeps
-            ' its old bound so the caller can see the widening.
+            ' its old bound so the caller can see the widening. A trimmed tail also moves the last
+            ' fetched end back, so a later end fetches the trimmed rows again.
             If result1 < 0 Then
                 mvarFechaIniAnterior = mvarFechaIni
             End If
             If result2 > 0 Then
                 mvarFechaFinAnterior = mvarFechaFin
+                mvarUltimaFecha = mvarFechaFin
             End If
             Me.Cursor = Cursors.Default
         Catch ex As Exception
@@ -345,8 +347,10 @@ Partial Public Class frmSuperGridResultados
                 ' Merge appends the previous rows after the new ones and adds any columns only the
                 ' old table has. The incremental start one second past the last end keeps fetched
                 ' rows from overlapping rows already held.
-                dtFinal.Merge(tableGlobal)
-                tableGlobal = dtFinal
+                Me.Invoke(New MethodInvoker(Sub()
+                                                dtFinal.Merge(tableGlobal)
+                                                tableGlobal = dtFinal
+                                            End Sub))
             End If
 
             ' The count includes rows kept from earlier loads, so the message appears only when
@@ -358,9 +362,11 @@ Partial Public Class frmSuperGridResultados
                 Exit Sub
             End If
 
-            _BaseColumnCount = tableGlobal.Columns.Count()
-            superGridControl1.PrimaryGrid.DataSource = tableGlobal
-            superGridControl1.PrimaryGrid.DataMember = "TABLA_GLOBAL"
+            Me.Invoke(New MethodInvoker(Sub()
+                                            _BaseColumnCount = tableGlobal.Columns.Count()
+                                            superGridControl1.PrimaryGrid.DataSource = tableGlobal
+                                            superGridControl1.PrimaryGrid.DataMember = "TABLA_GLOBAL"
+                                        End Sub))
 
 
             FuncionDeDelegado_MostrarCalculando(True)

@@ -172,7 +172,7 @@ Partial Public Class frmSuperGridResultados
             ' one. If it leaves Nothing, Rows throws and ConGlobal keeps its previous value.
             TablaParaInsertar = Nothing
             ' Column order across depths follows this ORDER BY.
-            ConsultaProfundidadesCTD = "SELECT " & "DISTINCT profundidadCTD AS Prof FROM CTD_datos " & "WHERE " & ConsultaBD & " " & "IDMMB03 = '" & IdMMB03Sql & "' ORDER BY idCTD, profundidadCTD"
+            ConsultaProfundidadesCTD = "SELECT " & "DISTINCT profundidadCTD AS Prof FROM CTD_datos " & "WHERE " & ConsultaBD & " " & "IDMMB03 = '" & IdMMB03Sql & "' ORDER BY profundidadCTD"
 
             Dim adapter As New MySqlDataAdapter
             ObtenerTabla(ConsultaProfundidadesCTD, adapter, TablaParaInsertar)

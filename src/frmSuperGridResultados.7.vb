@@ -330,8 +330,7 @@ Partial Public Class frmSuperGridResultados
                Cadena += vbNewLine
                Dim Fila As DataRow
                ' Encoding.UTF8 writes a byte order mark. The title line and the column names stay
-               ' in Cadena and go out with the first data row. With no rows the file is created
-               ' but left empty.
+               ' in Cadena and go out with the first data row, or alone when there are no rows.
                Using outfile As StreamWriter = New StreamWriter(dlg.FileName, False, UTF8Encoding.UTF8)
                   For nFila = 0 To tableGlobal.Rows.Count - 1
                      Fila = tableGlobal.Rows(nFila)
@@ -345,6 +344,7 @@ Partial Public Class frmSuperGridResultados
                         Cadena = ""
                      End If
                   Next
+                  If Cadena <> "" Then outfile.Write(Cadena)
                   outfile.Close()
                End Using
                MsgBoxOni("Fichero guardado.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
@@ -356,6 +356,7 @@ Partial Public Class frmSuperGridResultados
          End If
       Catch ex As Exception
          Me.Cursor = Cursors.Default
+         Me.Parent.Cursor = Cursors.Default
          Form1.Cursor = Cursors.Default
          MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
       End Try

@@ -4,13 +4,15 @@ Imports DevComponents.DotNetBar.SuperGrid
 ''' <summary>Job 15: the results grid (frmSuperGridResultados) opened from Form1's btnSuperGrid.</summary>
 Public Class ResultadosTests
 
-    ''' <summary>btnSuperGrid, then the station picked from btnEstaciones over the given range; waits for the grid.</summary>
-    Private Shared Function AbrirConDatos(f As Form1, desde As Date, hasta As Date) As frmSuperGridResultados
+    ''' <summary>btnSuperGrid, then the station picked from btnEstaciones over the given range (with the window's
+    ''' automatic update switched on if asked); waits for the grid.</summary>
+    Private Shared Function AbrirConDatos(f As Form1, desde As Date, hasta As Date, Optional automatica As Boolean = False) As frmSuperGridResultados
         Dim g = Ui.Run(Function()
                            Ui.Clic(f.btnSuperGrid)
                            Dim nuevo = f.MdiChildren.OfType(Of frmSuperGridResultados).Last()
                            nuevo.dtiInicio.Value = desde
                            nuevo.dtiFin.Value = hasta
+                           If automatica Then nuevo.swOnOff.Value = True
                            Ui.Clic(nuevo.btnEstaciones.SubItems.Cast(Of Object).First(Function(i) i.Text = "MMB03_A"))
                            Return nuevo
                        End Function)
@@ -30,6 +32,18 @@ Public Class ResultadosTests
     Private Shared Function HorasEnBBDD(desde As Date, hasta As Date) As Integer
         Return CInt(Ui.Run(Function() ejecutar_consulta_string("SELECT COUNT(DISTINCT datetimeMETEO) FROM METEO_datos WHERE idMMB03 = 101 AND datetimeMETEO BETWEEN '" &
                                                                 Format(desde, "yyyy-MM-dd HH:mm:00") & "' AND '" & Format(hasta, "yyyy-MM-dd HH:mm:59") & "'")))
+    End Function
+
+    ''' <summary>Runs a statement on the test database as the loader of the test rows does.</summary>
+    Private Shared Sub Sql(orden As String)
+        Dim p = Process.Start(New ProcessStartInfo("mysql", "mivatia -e """ & orden & """") With {.UseShellExecute = False})
+        p.WaitForExit()
+        Assert.Equal(0, p.ExitCode)
+    End Sub
+
+    ''' <summary>The header colour picker of the column context menu.</summary>
+    Private Shared Function Selector(g As frmSuperGridResultados) As DevComponents.DotNetBar.ColorPickerDropDown
+        Return Ui.Run(Function() CType(GetType(frmSuperGridResultados).GetProperty("cpColumnHeaderDropDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(g), DevComponents.DotNetBar.ColorPickerDropDown))
     End Function
 
     ''' <summary>A user's click on a column or group header of the grid (middle of the element).</summary>
@@ -79,6 +93,42 @@ Public Class ResultadosTests
                End Sub)
     End Sub
 
+    ''' <summary>Probes numbered from the bottom up: the CTD columns still come in depth order.</summary>
+    <Fact>
+    Public Sub Job15_ColumnasCTD_EnOrdenDeProfundidad_ConSondasNumeradasDesdeElFondo()
+        Dim f = Ui.Principal("MMB03_A", "101")
+        Try
+            Sql("UPDATE CTD_datos SET idCTD = 3 - idIntCTD WHERE idMMB03 = 101")
+            Dim g = AbrirConDatos(f, Now.AddHours(-6), Now)
+            Ui.Run(Sub()
+                       Assert.Equal({"CTDtemp00001.00", "CTDtemp00005.00", "CTDtemp00010.00", "CTDtemp00020.00"},
+                                    g.superGridControl1.PrimaryGrid.Columns.Select(Function(c) c.Name).Where(Function(n) n.StartsWith("CTDtemp")).ToArray())
+                       g.Close()
+                   End Sub)
+        Finally
+            Sql("UPDATE CTD_datos SET idCTD = idIntCTD WHERE idMMB03 = 101")
+        End Try
+    End Sub
+
+    ''' <summary>After the user drags the deepest level to the front of its group (the stand-in has no drag: the
+    ''' column's DisplayIndex is set as the drag sets it), a right-click on the group header and a colour paint the
+    ''' group's last column as shown.</summary>
+    <Fact>
+    Public Sub CabeceraDeGrupo_ClicDerechoTrasMoverUnaColumna_ColoreaSuUltimaColumna()
+        Dim f = Ui.Principal("MMB03_A", "101")
+        Dim g = AbrirConDatos(f, Now.AddHours(-6), Now)
+        Dim sg = g.superGridControl1, pg = sg.PrimaryGrid, color = Selector(g)
+        Dim temp = Ui.Run(Function() pg.ColumnHeader.GroupHeaders.Single().GroupHeaders.First(Function(h) h.Name = "CTD").GroupHeaders.First(Function(h) h.Name = "CTDtemp"))
+        Ui.Run(Sub() pg.Columns("CTDtemp00020.00").DisplayIndex = temp.StartDisplayIndex)
+        Pulsar(sg, temp, MouseButtons.Right)
+        Ui.Run(Sub()
+                   color.SelectedColor = Drawing.Color.Red
+                   Assert.Equal("CTDtemp00010.00", pg.Columns.ColumnAtDisplayIndex(temp.EndDisplayIndex).Name)
+                   Assert.Equal(Drawing.Color.Red.ToArgb, pg.Columns("CTDtemp00010.00").HeaderStyles.Default.Background.Color2.ToArgb)
+                   g.Close()
+               End Sub)
+    End Sub
+
     ''' <summary>
     ''' Layouts through the form's own handlers: a coloured header and a hidden column are saved under a name
     ''' (a coloured header used to overflow on save), the basic layout clears them, the named one brings them
@@ -94,7 +144,7 @@ Public Class ResultadosTests
             Dim g = AbrirConDatos(f, Now.AddHours(-6), Now)
             Dim sg = g.superGridControl1
             Dim pg = sg.PrimaryGrid
-            Dim color = Ui.Run(Function() CType(GetType(frmSuperGridResultados).GetProperty("cpColumnHeaderDropDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(g), DevComponents.DotNetBar.ColorPickerDropDown))
+            Dim color = Selector(g)
             ' The name typed in the InputBox of btnGuardarConfig.
             Ui.Run(Sub()
                        responder = New Windows.Forms.Timer With {.Interval = 100}
@@ -155,8 +205,9 @@ Public Class ResultadosTests
     End Sub
 
     ''' <summary>
-    ''' Asking again for the same station: a later end fetches only the new tail and merges it (no repeated
-    ''' hours), a later start drops the rows before it, and a range over the limit is refused.
+    ''' Asking again for the same station: an earlier end drops the tail, a later end then fetches what follows the
+    ''' rows held and merges it (no hour missing or repeated), a later start drops the rows before it, and a range
+    ''' over the limit is refused.
     ''' </summary>
     <Fact>
     Public Sub MismaEstacion_AmpliarYRecortarElRango()
@@ -174,6 +225,9 @@ Public Class ResultadosTests
                     End Sub
         Assert.Equal(HorasEnBBDD(t0.AddHours(-24), t0.AddHours(-12)), Horas().Count)
 
+        Pedir(t0.AddHours(-24), t0.AddHours(-18))
+        Esperar(Function() pg.FlatRows.Count = HorasEnBBDD(t0.AddHours(-24), t0.AddHours(-18)))
+
         Pedir(t0.AddHours(-24), t0)
         Esperar(Function() pg.FlatRows.Count = HorasEnBBDD(t0.AddHours(-24), t0))
         Ui.Esperar(500)
@@ -189,6 +243,28 @@ Public Class ResultadosTests
         Pedir(t0.AddDays(-40), t0)
         Ui.Run(Sub()
                    Assert.Contains("El rango de fechas supera un mes. No es posible continuar.", Ui.Mensajes)
+                   g.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>A first load with the window's automatic update on reads up to now; a later end then adds no hour twice.</summary>
+    <Fact>
+    Public Sub MismaEstacion_TrasCargarHastaAhora_UnFinPosteriorNoRepiteHoras()
+        Dim f = Ui.Principal("MMB03_A", "101")
+        Dim t0 = Now
+        Dim g = AbrirConDatos(f, t0.AddHours(-24), t0.AddHours(-12), automatica:=True)
+        Dim pg = g.superGridControl1.PrimaryGrid
+        Assert.Equal(HorasEnBBDD(t0.AddHours(-24), Now), Ui.Run(Function() pg.FlatRows.Count))
+        Ui.Run(Sub()
+                   g.swOnOff.Value = False
+                   g.dtiFin.Value = Now
+                   Ui.Clic(g.btnEstaciones.SubItems.Cast(Of Object).First(Function(i) i.Text = "MMB03_A"))
+               End Sub)
+        Ui.Esperar(2000)
+        Ui.Run(Sub()
+                   Dim horas = pg.FlatRows.Select(Function(r) CStr(r.GetCell(0).Value)).ToList()
+                   Assert.Equal(HorasEnBBDD(t0.AddHours(-24), Now), horas.Count)
+                   Assert.Equal(horas.Count, horas.Distinct().Count)
                    g.Close()
                End Sub)
     End Sub
