@@ -279,6 +279,15 @@ Partial Public Class frmSuperGridResultados
         ' "ADCPvel10".
         headerProjected.StartDisplayIndex = GetDisplayIndex(columns, parametro & ProfIni)
         headerProjected.EndDisplayIndex = GetDisplayIndex(columns, parametro & ProfFin)
+        ' The final range is chosen only by the data version. Version 1 uses the velz to cor
+        ' columns, and every other version uses vel to dir.
+        If CTE_VERSION_ACTUAL_DATOS = 1 Then
+            headerProjected.StartDisplayIndex = GetDisplayIndex(columns, "ProjectedInfoADCPvelz")
+            headerProjected.EndDisplayIndex = GetDisplayIndex(columns, "ProjectedInfoADCPcor")
+        Else
+            headerProjected.StartDisplayIndex = GetDisplayIndex(columns, "ProjectedInfoADCPvel")
+            headerProjected.EndDisplayIndex = GetDisplayIndex(columns, "ProjectedInfoADCPdir")
+        End If
 
         Return headerProjected
     End Function
