@@ -444,7 +444,7 @@ Partial Public Class frmSuperGridResultados
             _HitGroupHeader = e.GroupHeader
             Dim gridColumns As GridColumnCollection = e.GridPanel.Columns
             ' The range search starts from the column at the group's end index.
-            _HitColumn = gridColumns(e.GroupHeader.EndDisplayIndex)
+            _HitColumn = gridColumns.ColumnAtDisplayIndex(e.GroupHeader.EndDisplayIndex)
 
             GetSelectedColumnRange()
             ShowContextMenu(InColumnHeader)
