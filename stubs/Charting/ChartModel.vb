@@ -169,11 +169,8 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             If Owner IsNot Nothing Then Owner.Invalidate()
         End Sub
 
-        ' A disposed area or legend leaves its chart.
+        ' As in the real library, a disposed area or legend stays in its chart's collection until removed.
         Public Overridable Sub Dispose() Implements IDisposable.Dispose
-            If Collection IsNot Nothing Then Collection.Remove(Me)
-            Changed()
-            Owner = Nothing : Collection = Nothing
         End Sub
     End Class
 
@@ -402,6 +399,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
 
         Public Sub Add(item As T)
             If String.IsNullOrEmpty(item.Name) Then item.Name = mPrefix & (mList.Count + 1)
+            If IndexOf(item.Name) >= 0 Then Throw New ArgumentException("A chart element with the name '" & item.Name & "' already exists in the '" & Me.GetType().Name & "'.")
             item.Owner = mChart
             item.Collection = DirectCast(mList, IList)
             mList.Add(item)
