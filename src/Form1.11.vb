@@ -96,7 +96,7 @@ Partial Public Class Form1
                     ' the extra areas again.
                     If Not frmIn.Visible Then
 
-                        If frmIn.mvarMultiChart Then
+                        If frmIn.mvarMultiChart AndAlso frmIn.Chart1.ChartAreas.Count = 1 Then
                             ' Adds ChartArea2 to ChartArea9, giving nine areas that match
                             ' "ChartArea" & (IndNivel + 1) for levels 0 to 8.
                             For imv = 2 To 9

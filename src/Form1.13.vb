@@ -118,7 +118,7 @@ Partial Public Class Form1
             ' After a failure, the flag is lowered again so it does not stay raised on XY/polar
             ' charts.
             Try
-                For Each _Mdii In Me.MdiChildren
+                For Each _Mdii In Me.MdiChildren.OfType(Of frmGraf_XY_Polar)()
                     With CType(_Mdii, frmGraf_XY_Polar)
                         If .Name = frmGraf_XY_Polar.Name Then
                             .mvarActualizandoPropiedadesPorCodigo = False

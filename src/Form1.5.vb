@@ -272,6 +272,7 @@ Partial Public Class Form1
             Establecer_Claves_Seleccionadas()
             advEstaciones.Refresh()
         Catch ex As Exception
+            advEstaciones.EndUpdate()
             MsgBoxOni(ex.Message, vbCritical, vbOKCancel, "")
         End Try
 

@@ -56,7 +56,6 @@ Partial Public Class Form1
                 If TreesNodeContainer_PerfilesCorrientes.Length <> 0 Then
 
                     For Each NODO As Object In TreesNodeContainer_PerfilesCorrientes(0).Nodes
-                        If NODO.Checked = True Then
 
                             Dim Titulo_Ventana As String
                             Dim CabeceraSerie As String
@@ -65,7 +64,7 @@ Partial Public Class Form1
 
                             'Buscamos la fecha mas a la derecha para pintar la instantanea.
 
-                            If IsNothing(Tabla_Perfiles_OUT) Then
+                            If IsNothing(Tabla_Perfiles_OUT) AndAlso NODO.Checked Then
                                 ' Takes the latest reading at or before the current time, so rows
                                 ' with future timestamps are ignored.
                                 Dim sqlFecha1 = "SELECT MAX(datetimeCTD) AS datetimeCTD FROM CTD_datos WHERE idMMB03 = " + CStr(EstacionMMB03(Q).MMB03_ID) + " AND datetimeCTD <= '" + Format(Now, formato_fechahora_sql) + "'"
@@ -122,7 +121,7 @@ Partial Public Class Form1
 "WHERE idCTD = 0 AND idMMB03 = " + CStr(EstacionMMB03(Q).MMB03_ID) + " AND @fecha1 <= datetimeCTD AND datetimeCTD <= @fecha2 ORDER BY datetimeCTD DESC LIMIT 1) "
 
                                                 MiCommand = New MySqlDataAdapter
-                                                If ObtenerTabla_EntreFechas(sqlCTD_Datos_NO_TIME, MiCommand, mTable_CTD_Datos_Instantaneas, Fecha1.AddDays(-1), Fecha2) Then
+                                                If ObtenerTabla_EntreFechas(sqlCTD_Datos_NO_TIME, MiCommand, mTable_CTD_Datos_Instantaneas, Fecha1, Fecha2) Then
                                                     If Not IsNothing(mTable_CTD_Datos_Instantaneas) Then
                                                         If mTable_CTD_Datos_Instantaneas.Rows.Count > 0 Then
 
@@ -259,7 +258,7 @@ Partial Public Class Form1
 
                                 dTitulo_Eje_Y = Devolver_Texto_Unidad_CTD(NODO.Name)
 
-                                If TreesNodeContainer_PerfilesCorrientes(0).Checked OrElse (NODO.checked = True) Then
+                                If NODO.checked = True Then
                                     mvarAlgoActualizadoEn_GrafInstantaneas = True
 
                                     Grafica_Profundidad = CType(Crear_Formulario(Q, Titulo_Ventana, TIPO_GRAFICO.Profundidad, CStr(EstacionMMB03(Q).MMB03_ID), 2, VariableType_Orden_En_Options, -1D), frmGraf_Profundidad)
@@ -292,8 +291,6 @@ Partial Public Class Form1
                                     End If
                                 End If
                             End If
-
-                        End If
 
                         If ActualizadoNodo Then
                             Exit For

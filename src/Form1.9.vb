@@ -208,7 +208,7 @@ Partial Public Class Form1
             End If
 
 
-            Return result
+            Return True
         Catch ex As Exception
             ModMsgBox.MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
             Return result

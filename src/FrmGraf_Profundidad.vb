@@ -264,7 +264,7 @@ Public Class frmGraf_Profundidad
             tmpArray = System.Enum.GetNames(GetType(System.Windows.Forms.DataVisualization.Charting.SeriesChartType))
             For icont As Integer = 0 To tmpArray.Length - 1
                 ' Types whose names contain any of these substrings are left out of the list.
-                If InStr(tmpArray(icont), "100") = 0 And InStr(tmpArray(icont), "Bubble") = 0 And InStr(tmpArray(icont), "Renko") = 0 And InStr(tmpArray(icont), "ThreeLineBreak") = 0 And InStr(tmpArray(icont), "Kagi") = 0 And InStr(tmpArray(icont), "Piramid") = 0 And InStr(tmpArray(icont), "ErrorBar") = 0 And InStr(tmpArray(icont), "FastPoint") = 0 And InStr(tmpArray(icont), "PointAndFigure") = 0 And InStr(tmpArray(icont), "Funel") = 0 Then
+                If InStr(tmpArray(icont), "100") = 0 And InStr(tmpArray(icont), "Bubble") = 0 And InStr(tmpArray(icont), "Renko") = 0 And InStr(tmpArray(icont), "ThreeLineBreak") = 0 And InStr(tmpArray(icont), "Kagi") = 0 And InStr(tmpArray(icont), "Pyramid") = 0 And InStr(tmpArray(icont), "ErrorBar") = 0 And InStr(tmpArray(icont), "FastPoint") = 0 And InStr(tmpArray(icont), "PointAndFigure") = 0 And InStr(tmpArray(icont), "Funnel") = 0 Then
                     BtnSerie = New DevComponents.DotNetBar.ButtonItem(CStr(icont), tmpArray(icont))
                     AddHandler BtnSerie.Click, AddressOf Lista_ChartType_Click
                     BtnSerie.BeginGroup = True
@@ -317,14 +317,14 @@ Public Class frmGraf_Profundidad
             If Me.Tag = -1 Then Exit Sub
 
             Eliminar_FormsMDI_ListaDesplegable(Me.Text)             'Eliminamos Formulario de lista de asignacion de archivos
-            Eliminar_Series_ListaSeries(Me, TIPO_GRAFICO.Cartesiano)
+            Eliminar_Series_ListaSeries(Me, TIPO_GRAFICO.Profundidad)
 
             If Chart1.Series.Count > 0 Then Chart1.Series.Clear()
-            For Each [ChAr] As ChartArea In Chart1.ChartAreas
-                If [ChAr].Name <> "ChartArea1" Then [ChAr].Dispose()
+            For Each [ChAr] As ChartArea In Chart1.ChartAreas.ToList()
+                If [ChAr].Name <> "ChartArea1" Then Chart1.ChartAreas.Remove([ChAr]) : [ChAr].Dispose()
             Next
-            For Each LgAr As Legend In Chart1.Legends
-                If LgAr.Name <> "Legend1" Then LgAr.Dispose()
+            For Each LgAr As Legend In Chart1.Legends.ToList()
+                If LgAr.Name <> "Legend1" Then Chart1.Legends.Remove(LgAr) : LgAr.Dispose()
             Next
             dgvResultados.Rows.Clear()
             dgvResultados.Columns.Clear()
@@ -513,7 +513,7 @@ Public Class frmGraf_Profundidad
                 'infSerie(3) = tipo de grafico, donde 2 es de profundidad
                 Dim tipoGraf As Integer = CInt(infSerie(3))
                 Dim idChartArea As Integer = CInt(infSerie(4))
-                Dim in32() As String = Split(infSerie(5), Chr(9))
+                Dim in32() As String = Split(CorreccionDecimal(infSerie(5)), Chr(9))
                 Dim in33() As String = Split(CorreccionDecimal(infSerie(6)), Chr(9))
 
                 If tipoGraf = 2 Then
@@ -560,9 +560,8 @@ Public Class frmGraf_Profundidad
                 ' added at the end.
                 dgvResultados.Rows.Add(1)        'Primero, meto una fila
                 dgvResultados.Item(("cTiempo"), dgvResultados.Rows.Count - 1).Value = Format(valores(0), SG & " HH:mm:ss")     'Relleno los valores de tiempo en base a la pantalla y tiempo que hemos importado
-                For icont2 As Integer = 0 To valores.Count - 1          'Rellenamos los cajones inferiores
-                    ' The loop starts at column 0, so valores(0) is written again into the time
-                    ' column after the formatted value.
+                For icont2 As Integer = 1 To valores.Count - 1          'Rellenamos los cajones inferiores
+                    ' The loop starts at column 1, so the formatted time stays in the time column.
                     dgvResultados.Item(icont2, dgvResultados.Rows.Count - 1).Value = valores(icont2)
                 Next
             Next

@@ -100,7 +100,7 @@ Module ModConstantes
                     End If
                 End If
                 If c.haschildren Then
-                    Generalizar_ForeColor(c)
+                    Generalizar_ForeColor(c, HighlighterIn)
                 End If
             Next
         Catch ex As Exception
@@ -166,7 +166,7 @@ Module ModConstantes
             If MaxiIn = FormWindowState.Minimized Then minimizar = True
             Dim lstSubForms As New SortedList
 
-            If Not IsNothing(lstFormsMDI) Then lstSubForms = lstFormsPropiedades
+            If Not IsNothing(lstFormsPropiedades) Then lstSubForms = lstFormsPropiedades
             Dim i = lstSubForms.IndexOfKey(NombreForm)
             If i > -1 Then
                 ' The array order is {station index, chart type, location, size, minimized}.
@@ -207,7 +207,6 @@ Module ModConstantes
 
     Public Sub Eliminar_Series_ListaSeries(FrmIn As Form, TipoGrafico As TIPO_GRAFICO)
         Try
-            If TipoGrafico = TIPO_GRAFICO.Profundidad Then Exit Sub
             If TipoGrafico = TIPO_GRAFICO.Cartesiano Then
                 If FrmIn.Text = "" Then Exit Sub
                 ' Windows in the Importado state leave the station's series untouched.

@@ -235,7 +235,7 @@ Public Class frmGraf_XY_Polar
             Dim tmpArray() As String = System.Enum.GetNames(GetType(SeriesChartType))
             For icont As Integer = 0 To tmpArray.Length - 1
                 ' Types whose names contain any of these substrings are left out of the list.
-                If InStr(tmpArray(icont), "100") = 0 And InStr(tmpArray(icont), "Bubble") = 0 And InStr(tmpArray(icont), "Renko") = 0 And InStr(tmpArray(icont), "ThreeLineBreak") = 0 And InStr(tmpArray(icont), "Kagi") = 0 And InStr(tmpArray(icont), "Piramid") = 0 And InStr(tmpArray(icont), "ErrorBar") = 0 And InStr(tmpArray(icont), "FastPoint") = 0 And InStr(tmpArray(icont), "PointAndFigure") = 0 And InStr(tmpArray(icont), "Funel") = 0 Then
+                If InStr(tmpArray(icont), "100") = 0 And InStr(tmpArray(icont), "Bubble") = 0 And InStr(tmpArray(icont), "Renko") = 0 And InStr(tmpArray(icont), "ThreeLineBreak") = 0 And InStr(tmpArray(icont), "Kagi") = 0 And InStr(tmpArray(icont), "Pyramid") = 0 And InStr(tmpArray(icont), "ErrorBar") = 0 And InStr(tmpArray(icont), "FastPoint") = 0 And InStr(tmpArray(icont), "PointAndFigure") = 0 And InStr(tmpArray(icont), "Funnel") = 0 Then
                     Dim BtnSerie As New ButtonItem(CStr(icont), tmpArray(icont))
                     AddHandler BtnSerie.Click, AddressOf Lista_ChartType_Click
                     BtnSerie.BeginGroup = True
@@ -278,11 +278,11 @@ Public Class frmGraf_XY_Polar
             Eliminar_Series_ListaSeries(Me, TIPO_GRAFICO.Cartesiano)
 
             If Chart1.Series.Count > 0 Then Chart1.Series.Clear()
-            For Each [ChAr] As ChartArea In Chart1.ChartAreas
-                If [ChAr].Name <> "ChartArea1" Then [ChAr].Dispose()
+            For Each [ChAr] As ChartArea In Chart1.ChartAreas.ToList()
+                If [ChAr].Name <> "ChartArea1" Then Chart1.ChartAreas.Remove([ChAr]) : [ChAr].Dispose()
             Next
-            For Each LgAr As Legend In Chart1.Legends
-                If LgAr.Name <> "Legend1" Then LgAr.Dispose()
+            For Each LgAr As Legend In Chart1.Legends.ToList()
+                If LgAr.Name <> "Legend1" Then Chart1.Legends.Remove(LgAr) : LgAr.Dispose()
             Next
             dgvResultados.DataSource = Nothing
             dgvResultados.Rows.Clear()

@@ -71,6 +71,13 @@ Public Class GraficosTests
         Return dt
     End Function
 
+    ''' <summary>Runs a statement on the test database the way the loader does (mysql client).</summary>
+    Private Shared Sub Sql(orden As String)
+        Dim p = Process.Start(New ProcessStartInfo("mysql", "mivatia -e """ & orden & """") With {.UseShellExecute = False})
+        p.WaitForExit()
+        Assert.Equal(0, p.ExitCode)
+    End Sub
+
     Private Shared Function Valores(s As Series) As Double()
         Return s.Points.Cast(Of DataPoint).Select(Function(p) p.YValues(0)).ToArray()
     End Function
@@ -101,6 +108,20 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
+    Public Sub Job06_ArbolEstacion_RehacerConError_NoQuedaSinRepintar()
+        Dim f = Principal()
+        Ui.Run(Sub()
+                   'Un sensor sin lista de canales hace fallar la reconstrucción del árbol
+                   Dim canales = EstacionMMB03(0).lstCanales
+                   EstacionMMB03(0).lstCanales = New SortedList
+                   f.Actualizar_TreeView()
+                   EstacionMMB03(0).lstCanales = canales
+                   f.Actualizar_TreeView()
+                   Assert.Equal(0, CInt(f.advEstaciones.GetType().GetField("_UpdateDepth", PRIVADO).GetValue(f.advEstaciones)))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Job07_Actualizar_SeriesPorProfundidad_Polar_Perfil_Estadisticos_Comparativa()
         Dim f = Principal()
         Ui.Run(Sub()
@@ -111,7 +132,14 @@ Public Class GraficosTests
                    Ui.Marcar(f, "-1_OLAS_0_alt3")
                    Ui.Marcar(f, "-1_ADCP_2.50_vel")
                End Sub)
-        Ui.Actualizar(f)
+        'Una sonda más (30 m) cuya última lectura es de dos horas antes: no entra en el perfil instantáneo
+        Sql("INSERT INTO CTD_datos (fechaCTD, horaCTD, datetimeCTD, idMMB03, idCTD, numSerieCTD, profundidadCTD, temperaturaCTD, conductividadCTD, presionCTD, oxigenoCTD, salinidadCTD, velocidadCTD) " &
+            "SELECT DATE(t), TIME(t), t, 101, 4, 5104, 30, 11.5, 40, 30.2, 6, 35.7, 1495 FROM (SELECT MAX(datetimeCTD) - INTERVAL 2 HOUR AS t FROM CTD_datos WHERE idMMB03 = 101) m")
+        Try
+            Ui.Actualizar(f)
+        Finally
+            Sql("DELETE FROM CTD_datos WHERE idCTD = 4")
+        End Try
         Assert.Empty(Ui.Mensajes)
 
         Ui.Run(Sub()
@@ -160,10 +188,37 @@ Public Class GraficosTests
                    Assert.Equal({"MMB03_A (2.50 m.)"}, compVel.Chart1.Series.Cast(Of Series).Select(Function(s) s.Name).ToArray())
                End Sub)
 
-        'Desmarcar una capa quita su serie y deja la otra
-        Ui.Run(Sub() Ui.Marcar(f, "0_ADCP_7.00_vel", False))
+        'Desmarcar una capa quita su serie y deja la otra; desmarcar una variable del perfil cierra su ventana
+        Ui.Run(Sub()
+                   Ui.Marcar(f, "0_ADCP_7.00_vel", False)
+                   Ui.Marcar(f, "0_CTD_Instantanea_temp", False)
+               End Sub)
         Ui.Actualizar(f)
         Ui.Run(Sub() Assert.Equal({"Prof. = 2.50 m."}, Ventana(Of frmGraf_XY_Polar)(f, " MMB03_A -  Sensor ADCP:  Velocidad").Chart1.Series.Cast(Of Series).Select(Function(s) s.Name).ToArray()))
+        Assert.Null(Ventana(Of frmGraf_Profundidad)(f, " MMB03_A -  Sensor CTD:  Temperatura - Profundidad."))
+
+        'Cerrar una ventana de perfil quita su serie de las de la estación
+        Ui.Run(Sub()
+                   Assert.True(EstacionMMB03(0).lstSeries.ContainsKey("0_CTD_Instantanea_cond"))
+                   Ventana(Of frmGraf_Profundidad)(f, " MMB03_A -  Sensor CTD:  Conductividad - Profundidad.").Close()
+                   Assert.False(EstacionMMB03(0).lstSeries.ContainsKey("0_CTD_Instantanea_cond"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job07_DireccionMultigrafica_UnaLlamadaPorNivel_AntesDeMostrarse()
+        Dim f = Principal()
+        Ui.Mensajes.Clear()
+        Ui.Run(Sub()
+                   Dim dir As New frmGraf_XY_Polar With {.MdiParent = f, .Text = " MMB03_A -  Sensor ADCP:  Dirección", .mvarMultiChart = True, .Tag = 0}
+                   For nivel = 0 To 1
+                       Assert.True(f.Graficar_Formato_Direccion(dir, "Nivel " & nivel, "", {Now}, {90.0 + nivel}, False, nivel))
+                   Next
+                   Assert.Equal(9, dir.Chart1.ChartAreas.Count)
+                   Assert.Equal(360, dir.Chart1.Series("Nivel 1").Points.Count)
+                   dir.Close()
+               End Sub)
+        Assert.Empty(Ui.Mensajes)
     End Sub
 
     <Fact>
@@ -199,6 +254,10 @@ Public Class GraficosTests
                    Ui.Clic(items.First(Function(i) i.Text = "Todos"))
                    Assert.All(ctd.Chart1.ChartAreas.Cast(Of ChartArea), Sub(a) Assert.True(a.Visible))
                    Assert.Equal(32.0F, ctd.Chart1.ChartAreas("ChartArea2").Position.Width)
+                   'Borrar la ventana deja sólo el área y la leyenda iniciales
+                   Ui.Clic(ctd.btnBorrar)
+                   Assert.Equal({"ChartArea1"}, ctd.Chart1.ChartAreas.Cast(Of ChartArea).Select(Function(a) a.Name).ToArray())
+                   Assert.Equal({"Legend1"}, ctd.Chart1.Legends.Cast(Of Legend).Select(Function(l) l.Name).ToArray())
 
                    'Menú de tipo de gráfico
                    Dim vel = Ventana(Of frmGraf_XY_Polar)(f, " MMB03_A -  Sensor ADCP:  Velocidad")
@@ -272,6 +331,20 @@ Public Class GraficosTests
                                     importado.Chart1.Series(s.Name).Points.Cast(Of DataPoint).Select(Function(p) p.XValue).ToArray(), New TolDouble)
                    Next
                    Assert.False(importado.btnExportar.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job11_ImportarMsmProfundidad_ConOtroSeparadorDecimal()
+        Dim f = Principal()
+        Dim otro = If(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator = ",", ".", ",")
+        Dim serie = String.Join(vbNewLine, {"Temperatura", "3", "Profundidad (m)", "2", "0", "15" & otro & "5" & vbTab & "14" & otro & "25", "1" & vbTab & "5"})
+        Dim texto = String.Join("[##BLOQUE##]", {" MMB03_A -  Sensor CTD:  Temperatura - Profundidad.", "101", "frmGraf_Profundidad", "False", "Fecha fija", "2", serie, "", ""})
+        Ui.Run(Sub()
+                   Dim nuevo As New frmGraf_Profundidad With {.mvarTextoImportado = texto, .Text = "  (Importado 1)", .MdiParent = f, .mvarEstadoForm = 3, .Tag = -1}
+                   Assert.True(nuevo.Importar_Fichero_MSM_Graficos(texto))
+                   nuevo.Show()
+                   Assert.Equal({15.5, 14.25}, nuevo.Chart1.Series("Temperatura").Points.Select(Function(p) p.XValue).ToArray())
                End Sub)
     End Sub
 
