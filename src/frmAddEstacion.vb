@@ -112,7 +112,8 @@ Public Class frmAddEstacion
 
 
             ' The list changes here, before the database check. The settings are saved only once
-            ' the check passes.
+            ' the check passes; a rejected key gives the station back its earlier key.
+            Dim ClaveAnterior As Object = Me.lstClaves(Me.cmbEstaciones.Text)
             If Me.lstClaves.IndexOfKey(Me.cmbEstaciones.Text) = -1 Then
 
                 Me.lstClaves.Add(Me.cmbEstaciones.Text, Me.txtClave.Text)
@@ -148,6 +149,7 @@ Public Class frmAddEstacion
             If ejecutar_consulta_string("SELECT idMMB03c FROM MMB03_config WHERE aliasMMB03c = '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(Me.cmbEstaciones.Text) & "'") <> Me.txtClave.Text Then
 
                 Call MsgBoxOni("La clave no es correcta.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkCancel, "")
+                If IsNothing(ClaveAnterior) Then Me.lstClaves.Remove(Me.cmbEstaciones.Text) Else Me.lstClaves(Me.cmbEstaciones.Text) = ClaveAnterior
 
                 'Mostramos el estado de activo
                 Me.Cursor = Cursors.Default

@@ -93,9 +93,9 @@ Public Class frmImagenes
                     '
                     If EstacionMMB03(i).MMB03_Alias = sender.name Then
                         btnEstaciones.Text = EstacionMMB03(i).MMB03_Alias
+                        Cerrar_subVentantas_Actuales()
                         mvarIndEst = i
                         mvarIdEstacion = EstacionMMB03(i).MMB03_ID
-                        Cerrar_subVentantas_Actuales()
                         Cargar_Imagenes_Disponibles()
                         Exit For
                     End If
@@ -199,7 +199,7 @@ Public Class frmImagenes
         Try
             bm.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
             ' Returns DBNull.Value instead of throwing when encoding fails.
-            Return ms.GetBuffer
+            Return ms.ToArray
         Catch
             Return DBNull.Value
         End Try
@@ -222,7 +222,9 @@ Public Class frmImagenes
             If GenerarMiniatura Then
                 ' The thumbnail is stretched to 70 by 70 whatever the picture's aspect ratio. Row
                 ' height 90 leaves a margin.
-                Return New Bitmap(bm, 70, 70)
+                Using bm
+                    Return New Bitmap(bm, 70, 70)
+                End Using
             Else
                 Return bm
             End If
@@ -299,9 +301,9 @@ Public Class frmImagenes
             If InStr(dgvImagenes.Columns(iCol).HeaderText, "Imagen") > 0 Then
                 Dim pbx As Image = dgvImagenes.Item("cImg", iRow).Value
                 ' The title is how the window is identified. It is matched here to reuse an open
-                ' window, and it is searched for "Foto: " when closing. Photos with the same
-                ' minute and direction get the same title.
-                Dim Titulo As String = "Foto: " & dgvImagenes.Item("cFecha_Hora", iRow).Value & " : " & dgvImagenes.Columns(iCol).HeaderText & " Dirección: " & dgvImagenes.Item("cDirecion", iRow).Value
+                ' window, and it is searched for "Foto: " when closing. The row number keeps apart
+                ' photos with the same minute and direction.
+                Dim Titulo As String = "Foto: " & dgvImagenes.Item("cFecha_Hora", iRow).Value & " : " & dgvImagenes.Columns(iCol).HeaderText & " Dirección: " & dgvImagenes.Item("cDirecion", iRow).Value & " (" & iRow + 1 & ")"
                 For Each Frm As Form In Form1.MdiChildren
                     If Frm.Text = Titulo Then
                         Frm.Activate()
@@ -343,7 +345,7 @@ Public Class frmImagenes
             With btnVentanasActivas
                 Dim nuevoItem As New DevComponents.DotNetBar.ButtonItem(NombreForm, NombreForm)
                 AddHandler nuevoItem.Click, AddressOf Lista_Desplegable_FormsAbiertos_Click
-                lstVent.Add(NombreForm, NombreForm)
+                If lstVent.ContainsKey(NombreForm) Then .SubItems.Remove(NombreForm) Else lstVent.Add(NombreForm, NombreForm)
                 lstVentanas = lstVent
                 ' The submenu is kept in the same sorted order as lstVentanas. This relies on
                 ' every submenu item having been added through this method.
@@ -370,6 +372,7 @@ Public Class frmImagenes
             ' Hay que eliminarlo de la lista desplegable del boton
             '
             btnVentanasActivas.SubItems.Remove(sender.name)
+            lstVentanas.Remove(sender.name)
 
         Catch ex As Exception
             MsgBoxOni(ex.Message, vbCritical, vbOKCancel, "")

@@ -51,7 +51,7 @@ Public Class frmPosicionBoyas
             MiMapa.MaxZoom = 50
             MiMapa.MinZoom = 0
             MiMapa.Zoom = 7
-            MiMapa.Overlays.Add(Markers)
+            If Not MiMapa.Overlays.Contains(Markers) Then MiMapa.Overlays.Add(Markers)
 
             ' If the text matches a list item, setting it raises SelectedIndexChanged. That
             ' handler shows the provider warning and replaces the zoom limits and zoom set just
@@ -115,7 +115,7 @@ Public Class frmPosicionBoyas
             SQL = "SELECT datetimeMMB03 AS FechaHora, idMMB03, 'xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx' AS Nombre ,latitudMMB03 AS Latitud ,longitudMMB03 AS Longitud, Vbateria AS Batería ,V1 ,V2 ,V3, 0 AS 'Distancia (m.)' " &
                   "FROM MMB03_datos " &
                   "WHERE latitudMMB03 IS NOT NULL " &
-                  "AND '" & Format(dtiTimeIni, formato_fechahora_sql) & "' < datetimeMMB03 AND datetimeMMB03 < '" & Format(dtiTimeFin, formato_fechahora_sql) & "' " &
+                  "AND '" & Format(dtiTimeIni, formato_fechahora_sql) & "' <= datetimeMMB03 AND datetimeMMB03 <= '" & Format(dtiTimeFin, formato_fechahora_sql) & "' " &
                   "ORDER BY idMMB03, datetimeMMB03 DESC"
 
             If ObtenerTabla(SQL, da, dt) Then
@@ -249,15 +249,15 @@ Public Class frmPosicionBoyas
             'ICONOS PARA MARCADORES
             Select Case tipo_marker
                 Case 0
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), New Bitmap(My.Resources.Pos01t2)) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pos01t2) '// pon imagen al marcador
                 Case 1
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), New Bitmap(My.Resources.Pos01t2)) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pos01t2) '// pon imagen al marcador
                 Case 2
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), New Bitmap(My.Resources.boya_24)) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.boya_24) '// pon imagen al marcador
                 Case 3
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), New Bitmap(My.Resources.Pointer)) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pointer) '// pon imagen al marcador
                 Case Else
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), New Bitmap(My.Resources.Pos01t2)) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pos01t2) '// pon imagen al marcador
             End Select
 
             marker.ToolTipText = texto
@@ -283,7 +283,7 @@ Public Class frmPosicionBoyas
             myPolygon.Stroke = New Pen(ColorIn, 2)
 
             polyOverlay.Polygons.Add(myPolygon)
-            MiMapa.Overlays.Add(polyOverlay)
+            If Not MiMapa.Overlays.Contains(polyOverlay) Then MiMapa.Overlays.Add(polyOverlay)
 
         Catch ex As Exception
         End Try

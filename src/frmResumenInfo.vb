@@ -135,7 +135,7 @@ Public Class frmResumenInfo
                         LabelX3.Text = "Tamaño de celda: " & dt(0)("PlanFino_CellSize") & " m."
                     End If
                     If Not IsDBNull(dt(0)("PlanFino_NumCapas")) Then
-                        LabelX5.Text = "Nº Capas: " & dt(0)("PlanFino_NumCapas") & " m."
+                        LabelX5.Text = "Nº Capas: " & dt(0)("PlanFino_NumCapas")
                     End If
                     If Not IsDBNull(dt(0)("PlanGrueso_Calado")) Then
                         LabelX6.Text = "Calado: " & dt(0)("PlanGrueso_Calado") & " m."
@@ -147,7 +147,7 @@ Public Class frmResumenInfo
                         LabelX8.Text = "Tamaño de celda: " & dt(0)("PlanGrueso_CellSize") & " m."
                     End If
                     If Not IsDBNull(dt(0)("PlanGrueso_NumCapas")) Then
-                        LabelX10.Text = "Nº Capas: " & dt(0)("PlanGrueso_NumCapas") & " m."
+                        LabelX10.Text = "Nº Capas: " & dt(0)("PlanGrueso_NumCapas")
                     End If
                 End If
             End If
@@ -209,11 +209,11 @@ Public Class frmResumenInfo
                 LabelX24.Text = "Dirección: " & EstacionMMB03(mvarIndEst).lstConfig(CTE_SENSORES.OLAS).Unidades(CTE_CANALES_OLEAJE.CANAL_DIR_MEDIA)
             End If
 
-            LabelX35.Text = "Tiempo de promedio: "
-            LabelX36.Text = "Altura mínima: "
-            LabelX37.Text = "Altura máxima: "
-            LabelX38.Text = "Periodo mínimo: "
-            LabelX40.Text = "Periodo máximo: "
+            LabelX35.Text = "Tiempo de promedio: - minutos"
+            LabelX36.Text = "Altura mínima: - cm."
+            LabelX37.Text = "Altura máxima: - cm."
+            LabelX38.Text = "Periodo mínimo: - seg."
+            LabelX40.Text = "Periodo máximo: - seg."
 
             Dim dt As New DataTable, sSQL, id As String
 

@@ -5,7 +5,7 @@ Partial Public NotInheritable Class frmSplashScreen
     Private Sub frmSplashScreen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
-        ' The first tick, after 3000 ms, closes the form.
+        ' The first tick, after 3000 ms, releases the timer and closes the form.
         tmrComunicaciones.Interval = 3000
         tmrComunicaciones.Enabled = True
 
@@ -22,6 +22,7 @@ Partial Public NotInheritable Class frmSplashScreen
     Private Sub FuncionTimer() Handles tmrComunicaciones.Tick
 
         Try
+            tmrComunicaciones.Dispose()
             Me.Close()
 
         Catch ex As Exception

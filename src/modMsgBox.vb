@@ -45,6 +45,7 @@ Module ModMsgBox
             ' Reset here so a result from an earlier call is never returned.
             mvarRespuestaMsgBoxOni = MsgBoxResult.No
             Formulario.ShowDialog()
+            Formulario.Dispose()
 
             Return mvarRespuestaMsgBoxOni
 

@@ -8,6 +8,13 @@ Public Class VentanasTests
         Return boton.SubItems.Cast(Of Object).First(Function(i) i.Text = texto)
     End Function
 
+    ''' <summary>The user double-clicks the thumbnail of the row.</summary>
+    Private Shared Sub AbrirFoto(im As frmImagenes, fila As Integer)
+        im.dgvImagenes.CurrentCell = im.dgvImagenes.Item("cImgMini", fila)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+            .Invoke(im.dgvImagenes, {New DataGridViewCellEventArgs(im.dgvImagenes.Columns("cImgMini").Index, fila)})
+    End Sub
+
     ' ---------------------------------------------------------------- 17: resumen de estación
 
     <Fact>
@@ -123,9 +130,7 @@ Public Class VentanasTests
                    Assert.Equal(New Size(70, 70), CType(im.dgvImagenes.Item("cImgMini", 0).Value, Image).Size)
 
                    ' Double-click on a thumbnail: the viewer with the picture.
-                   im.dgvImagenes.CurrentCell = im.dgvImagenes.Item("cImgMini", 0)
-                   GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-                       .Invoke(im.dgvImagenes, {New DataGridViewCellEventArgs(im.dgvImagenes.Columns("cImgMini").Index, 0)})
+                   AbrirFoto(im, 0)
                    Dim v = f.MdiChildren.OfType(Of frmVisor).Single()
                    Assert.StartsWith("Foto: ", v.Text)
                    Assert.Same(im.dgvImagenes.Item("cImg", 0).Value, v.pbox.Image)
@@ -155,6 +160,55 @@ Public Class VentanasTests
             Assert.Equal(New Size(16, 16), img.Size)
         End Using
         IO.File.Delete(ruta)
+    End Sub
+
+    <Fact>
+    Public Sub Job19_CambioDeEstacion_CierraLosVisoresDeLaAnterior()
+        Dim f = Ui.Principal("MMB03_B", "102")
+        Ui.Principal("MMB03_A", "101")
+        Ui.Mensajes.Clear()
+        Ui.Run(Sub()
+                   Ui.Clic(f.btnImagenes)
+                   Dim im = f.MdiChildren.OfType(Of frmImagenes).Single()
+                   im.dtiInicio.Value = Now.AddDays(-2)
+                   Ui.Clic(Elemento(im.btnEstaciones, "MMB03_A"))
+                   AbrirFoto(im, 0)
+                   ' Another station: the first station's viewers close and leave the list.
+                   Ui.Clic(Elemento(im.btnEstaciones, "MMB03_B"))
+                   Assert.Empty(f.MdiChildren.OfType(Of frmVisor))
+                   Assert.Empty(im.btnVentanasActivas.SubItems)
+                   im.Close()
+               End Sub)
+        Assert.Empty(Ui.Mensajes)
+    End Sub
+
+    <Fact>
+    Public Sub Job19_DosVentanasDeImagenes_FotoCerradaSeAbreOtraVez()
+        Dim f = Ui.Principal("MMB03_A", "101")
+        Ui.Mensajes.Clear()
+        Ui.Run(Sub()
+                   Ui.Clic(f.btnImagenes)
+                   Ui.Clic(f.btnImagenes)
+                   For Each w In f.MdiChildren.OfType(Of frmImagenes)
+                       w.dtiInicio.Value = Now.AddDays(-2)
+                       Ui.Clic(Elemento(w.btnEstaciones, "MMB03_A"))
+                   Next
+                   ' Each window opens a photo; both viewers are closed and the photos opened again.
+                   Dim ims = f.MdiChildren.OfType(Of frmImagenes).ToList()
+                   AbrirFoto(ims(0), 0)
+                   AbrirFoto(ims(1), 1)
+                   For Each v In f.MdiChildren.OfType(Of frmVisor).ToList()
+                       v.Close()
+                   Next
+                   AbrirFoto(ims(0), 0)
+                   AbrirFoto(ims(1), 1)
+                   Assert.Equal(2, f.MdiChildren.OfType(Of frmVisor).Count)
+                   Assert.All(ims, Sub(w) Assert.Single(w.btnVentanasActivas.SubItems))
+                   For Each w In f.MdiChildren.OfType(Of frmImagenes)
+                       w.Close()
+                   Next
+               End Sub)
+        Assert.Empty(Ui.Mensajes)
     End Sub
 
     <Fact>
