@@ -71,13 +71,6 @@ Public Class GraficosTests
         Return dt
     End Function
 
-    ''' <summary>Runs a statement on the test database the way the loader does (mysql client).</summary>
-    Private Shared Sub Sql(orden As String)
-        Dim p = Process.Start(New ProcessStartInfo("mysql", "mivatia -e """ & orden & """") With {.UseShellExecute = False})
-        p.WaitForExit()
-        Assert.Equal(0, p.ExitCode)
-    End Sub
-
     Private Shared Function Valores(s As Series) As Double()
         Return s.Points.Cast(Of DataPoint).Select(Function(p) p.YValues(0)).ToArray()
     End Function
@@ -133,12 +126,12 @@ Public Class GraficosTests
                    Ui.Marcar(f, "-1_ADCP_2.50_vel")
                End Sub)
         'Una sonda más (30 m) cuya última lectura es de dos horas antes: no entra en el perfil instantáneo
-        Sql("INSERT INTO CTD_datos (fechaCTD, horaCTD, datetimeCTD, idMMB03, idCTD, numSerieCTD, profundidadCTD, temperaturaCTD, conductividadCTD, presionCTD, oxigenoCTD, salinidadCTD, velocidadCTD) " &
+        Ui.Sql("INSERT INTO CTD_datos (fechaCTD, horaCTD, datetimeCTD, idMMB03, idCTD, numSerieCTD, profundidadCTD, temperaturaCTD, conductividadCTD, presionCTD, oxigenoCTD, salinidadCTD, velocidadCTD) " &
             "SELECT DATE(t), TIME(t), t, 101, 4, 5104, 30, 11.5, 40, 30.2, 6, 35.7, 1495 FROM (SELECT MAX(datetimeCTD) - INTERVAL 2 HOUR AS t FROM CTD_datos WHERE idMMB03 = 101) m")
         Try
             Ui.Actualizar(f)
         Finally
-            Sql("DELETE FROM CTD_datos WHERE idCTD = 4")
+            Ui.Sql("DELETE FROM CTD_datos WHERE idCTD = 4")
         End Try
         Assert.Empty(Ui.Mensajes)
 

@@ -34,13 +34,6 @@ Public Class ResultadosTests
                                                                 Format(desde, "yyyy-MM-dd HH:mm:00") & "' AND '" & Format(hasta, "yyyy-MM-dd HH:mm:59") & "'")))
     End Function
 
-    ''' <summary>Runs a statement on the test database as the loader of the test rows does.</summary>
-    Private Shared Sub Sql(orden As String)
-        Dim p = Process.Start(New ProcessStartInfo("mysql", "mivatia -e """ & orden & """") With {.UseShellExecute = False})
-        p.WaitForExit()
-        Assert.Equal(0, p.ExitCode)
-    End Sub
-
     ''' <summary>The header colour picker of the column context menu.</summary>
     Private Shared Function Selector(g As frmSuperGridResultados) As DevComponents.DotNetBar.ColorPickerDropDown
         Return Ui.Run(Function() CType(GetType(frmSuperGridResultados).GetProperty("cpColumnHeaderDropDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(g), DevComponents.DotNetBar.ColorPickerDropDown))
@@ -98,7 +91,7 @@ Public Class ResultadosTests
     Public Sub Job15_ColumnasCTD_EnOrdenDeProfundidad_ConSondasNumeradasDesdeElFondo()
         Dim f = Ui.Principal("MMB03_A", "101")
         Try
-            Sql("UPDATE CTD_datos SET idCTD = 3 - idIntCTD WHERE idMMB03 = 101")
+            Ui.Sql("UPDATE CTD_datos SET idCTD = 3 - idIntCTD WHERE idMMB03 = 101")
             Dim g = AbrirConDatos(f, Now.AddHours(-6), Now)
             Ui.Run(Sub()
                        Assert.Equal({"CTDtemp00001.00", "CTDtemp00005.00", "CTDtemp00010.00", "CTDtemp00020.00"},
@@ -106,7 +99,7 @@ Public Class ResultadosTests
                        g.Close()
                    End Sub)
         Finally
-            Sql("UPDATE CTD_datos SET idCTD = idIntCTD WHERE idMMB03 = 101")
+            Ui.Sql("UPDATE CTD_datos SET idCTD = idIntCTD WHERE idMMB03 = 101")
         End Try
     End Sub
 

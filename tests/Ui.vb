@@ -62,6 +62,13 @@ Friend NotInheritable Class Ui
             End Sub)
     End Sub
 
+    ''' <summary>Runs a statement on the test database the way the loader does (mysql client).</summary>
+    Public Shared Sub Sql(orden As String)
+        Dim p = Process.Start(New ProcessStartInfo("mysql", "mivatia -e """ & orden & """") With {.UseShellExecute = False})
+        p.WaitForExit()
+        Assert.Equal(0, p.ExitCode)
+    End Sub
+
     ''' <summary>Clicks a ribbon or menu item (a DotNetBar ButtonItem) as the user's click does.</summary>
     Public Shared Sub Clic(item As Object)
         item.GetType().GetMethod("DoClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(item, Nothing)
