@@ -559,9 +559,9 @@ Public Class frmGraf_Profundidad
                 ' One row per line; the export removed the final line break, so no blank row is
                 ' added at the end.
                 dgvResultados.Rows.Add(1)        'Primero, meto una fila
-                dgvResultados.Item(("cTiempo"), dgvResultados.Rows.Count - 1).Value = Format(valores(0), SG & " HH:mm:ss")     'Relleno los valores de tiempo en base a la pantalla y tiempo que hemos importado
+                dgvResultados.Item(("cTiempo"), dgvResultados.Rows.Count - 1).Value = valores(0)     'La primera columna exportada (la profundidad) tal como se leyó: Format de un texto devuelve el patrón
                 For icont2 As Integer = 1 To valores.Count - 1          'Rellenamos los cajones inferiores
-                    ' The loop starts at column 1, so the formatted time stays in the time column.
+                    ' The loop starts at column 1, so the first value stays in the time column.
                     dgvResultados.Item(icont2, dgvResultados.Rows.Count - 1).Value = valores(icont2)
                 Next
             Next

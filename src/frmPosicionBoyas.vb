@@ -12,6 +12,8 @@ Public Class frmPosicionBoyas
     Private lstColores As New List(Of Color)
     Dim Markers As New GMapOverlay("markers") ' creamos el marco para donde pondremos las marcas donde ubicamos las estaciones
     Dim polyOverlay As New GMapOverlay("polygons") ' Para graficar las zonas poligonales
+    ' Each My.Resources access makes a new bitmap, so every marker shares these three.
+    Private Shared ReadOnly IconoPosicion As Bitmap = My.Resources.Pos01t2, IconoBoya As Bitmap = My.Resources.boya_24, IconoPuntero As Bitmap = My.Resources.Pointer
     Public mvarEstaMaximizadoRealmente As Boolean = False
     Public mvarActualizando As Boolean = False
     Public mvarSizeNormal As New Point(840, 520)
@@ -249,15 +251,15 @@ Public Class frmPosicionBoyas
             'ICONOS PARA MARCADORES
             Select Case tipo_marker
                 Case 0
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pos01t2) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), IconoPosicion) '// pon imagen al marcador
                 Case 1
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pos01t2) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), IconoPosicion) '// pon imagen al marcador
                 Case 2
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.boya_24) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), IconoBoya) '// pon imagen al marcador
                 Case 3
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pointer) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), IconoPuntero) '// pon imagen al marcador
                 Case Else
-                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), My.Resources.Pos01t2) '// pon imagen al marcador
+                    marker = New GMarkerGoogle(New PointLatLng(Latitud, Longitud), IconoPosicion) '// pon imagen al marcador
             End Select
 
             marker.ToolTipText = texto

@@ -357,12 +357,14 @@ Public Class GraficosTests
         Dim f = Principal()
         Dim otro = If(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator = ",", ".", ",")
         Dim serie = String.Join(vbNewLine, {"Temperatura", "3", "Profundidad (m)", "2", "0", "15" & otro & "5" & vbTab & "14" & otro & "25", "1" & vbTab & "5"})
-        Dim texto = String.Join("[##BLOQUE##]", {" MMB03_A -  Sensor CTD:  Temperatura - Profundidad.", "101", "frmGraf_Profundidad", "False", "Fecha fija", "2", serie, "", ""})
+        Dim texto = String.Join("[##BLOQUE##]", {" MMB03_A -  Sensor CTD:  Temperatura - Profundidad.", "101", "frmGraf_Profundidad", "False", "Fecha fija", "2", serie, "Profundidad" & vbTab & "Temperatura" & vbTab & vbNewLine & "2" & vbTab & "14", ""})
         Ui.Run(Sub()
                    Dim nuevo As New frmGraf_Profundidad With {.mvarTextoImportado = texto, .Text = "  (Importado 1)", .MdiParent = f, .mvarEstadoForm = 3, .Tag = -1}
                    Assert.True(nuevo.Importar_Fichero_MSM_Graficos(texto))
                    nuevo.Show()
                    Assert.Equal({15.5, 14.25}, nuevo.Chart1.Series("Temperatura").Points.Select(Function(p) p.XValue).ToArray())
+                   'La rejilla conserva la profundidad en su primera columna
+                   Assert.Equal({"2", "14"}, {nuevo.dgvResultados("cTiempo", 0).Value, nuevo.dgvResultados("Temperatura", 0).Value})
                End Sub)
     End Sub
 
