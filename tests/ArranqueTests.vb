@@ -1,10 +1,10 @@
 Imports MivaTia
 
-''' <summary>Jobs 1-5: start behind the licence check, clock, maker's page, connection, stations.</summary>
+''' <summary>Start behind the licence check, clock, maker's page, connection, stations.</summary>
 Public Class ArranqueTests
 
     <Fact>
-    Public Sub Job01_SerieIncorrectaRechazada_YPrincipalConCinta()
+    Public Sub SerieIncorrectaRechazada_YPrincipalConCinta()
         Ui.Run(Sub()
                    Dim dlg As New frmSerial
                    dlg.Show()
@@ -26,7 +26,7 @@ Public Class ArranqueTests
     End Sub
 
     <Fact>
-    Public Sub Job02_RelojMuestraLaHoraActual()
+    Public Sub RelojMuestraLaHoraActual()
         Dim f = Ui.Principal()
         Ui.Esperar(1500)
         Dim texto = Ui.Run(Function() f.lblFechaHora.Text)
@@ -35,7 +35,7 @@ Public Class ArranqueTests
     End Sub
 
     <Fact>
-    Public Sub Job03_PaginaDelFabricanteEnElNavegador()
+    Public Sub PaginaDelFabricanteEnElNavegador()
         'El botón abre la URL del fabricante con Process.Start. Con un abridor (xdg-open) lo recibe;
         'el Mono de esta máquina no entrega URLs a ninguno y responde "Cannot find the specified file".
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_xdg")
@@ -63,7 +63,7 @@ Public Class ArranqueTests
     End Sub
 
     <Fact>
-    Public Sub Job04_ConexionBBDD_BuenaYMalaServidor()
+    Public Sub ConexionBBDD_BuenaYMalaServidor()
         Ui.BaseDatos()
         Ui.Run(Sub()
                    Ui.Ajustes.CadenaConexion = ""
@@ -93,7 +93,7 @@ Public Class ArranqueTests
     End Sub
 
     <Fact>
-    Public Sub Job05_AnadirEstacion_ClaveBuenaYMala()
+    Public Sub AnadirEstacion_ClaveBuenaYMala()
         Dim f = Ui.Principal()
         Ui.Run(Sub()
                    Ui.Ajustes.ClavesEstaciones = ""

@@ -4,7 +4,7 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Imports DevComponents.AdvTree
 Imports MySql.Data.MySqlClient
 
-''' <summary>Jobs 6, 7, 10, 11: station tree, Update drawing the charts, chart window tools, import.</summary>
+''' <summary>Station tree, Update drawing the charts, chart window tools, import.</summary>
 Public Class GraficosTests
 
     Private Const PRIVADO As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
@@ -76,7 +76,7 @@ Public Class GraficosTests
     End Function
 
     <Fact>
-    Public Sub Job06_ArbolEstacion_CapaMarcaCanales_YMarcarOperaciones()
+    Public Sub ArbolEstacion_CapaMarcaCanales_YMarcarOperaciones()
         Dim f = Principal()
         Ui.Run(Sub()
                    Ui.Marcar(f, "0_ADCP_2.50")
@@ -101,7 +101,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job06_ArbolEstacion_RehacerConError_NoQuedaSinRepintar()
+    Public Sub ArbolEstacion_RehacerConError_NoQuedaSinRepintar()
         Dim f = Principal()
         Ui.Run(Sub()
                    'Un sensor sin lista de canales hace fallar la reconstrucción del árbol
@@ -115,7 +115,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job07_Actualizar_SeriesPorProfundidad_Polar_Perfil_Estadisticos_Comparativa()
+    Public Sub Actualizar_SeriesPorProfundidad_Polar_Perfil_Estadisticos_Comparativa()
         Dim f = Principal()
         Ui.Run(Sub()
                    Ui.Marcar(f, "0_ADCP_2.50_vel")
@@ -199,7 +199,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job07_DireccionMultigrafica_UnaLlamadaPorNivel_AntesDeMostrarse()
+    Public Sub DireccionMultigrafica_UnaLlamadaPorNivel_AntesDeMostrarse()
         Dim f = Principal()
         Ui.Mensajes.Clear()
         Ui.Run(Sub()
@@ -215,7 +215,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job07_NadaMarcado_Aviso()
+    Public Sub NadaMarcado_Aviso()
         Dim f = Principal()
         Ui.Actualizar(f)
         Assert.Contains("No ha seleccionado nada para graficar.", Ui.Mensajes)
@@ -223,7 +223,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job07_CargaParcial_CapaNuevaConTodoElRango_YOlasConservadas()
+    Public Sub CargaParcial_CapaNuevaConTodoElRango_YOlasConservadas()
         Principal()
         Ui.Run(Sub()
                    Dim i = EstacionMMB03(0).IndexOf(101), ini = Now.AddHours(-80), fin = Now
@@ -248,7 +248,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job10_HerramientasVentana_Tipo_Areas_Tabla_Puntos_Exportar()
+    Public Sub HerramientasVentana_Tipo_Areas_Tabla_Puntos_Exportar()
         Dim f = Principal()
         Ui.Run(Sub()
                    f.chkCTD_9graficas.Checked = True
@@ -316,7 +316,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ImportarMsmExportado_MismaGrafica()
+    Public Sub ImportarMsmExportado_MismaGrafica()
         Dim f = Principal()
         Ui.Run(Sub()
                    Ui.Marcar(f, "0_ADCP_2.50_vel")
@@ -353,7 +353,7 @@ Public Class GraficosTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ImportarMsmProfundidad_ConOtroSeparadorDecimal()
+    Public Sub ImportarMsmProfundidad_ConOtroSeparadorDecimal()
         Dim f = Principal()
         Dim otro = If(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator = ",", ".", ",")
         Dim serie = String.Join(vbNewLine, {"Temperatura", "3", "Profundidad (m)", "2", "0", "15" & otro & "5" & vbTab & "14" & otro & "25", "1" & vbTab & "5"})

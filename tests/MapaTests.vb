@@ -1,7 +1,7 @@
 Imports MivaTia
 Imports GMap.NET.WindowsForms
 
-''' <summary>Job 16: the buoy positions map (frmPosicionBoyas) over the test rows of stations MMB03_A and MMB03_B.</summary>
+''' <summary>The buoy positions map (frmPosicionBoyas) over the test rows of stations MMB03_A and MMB03_B.</summary>
 Public Class MapaTests
 
     ' Hourly rows of each station inside the range that Abrir sets: the newest hour and the five before it.
@@ -48,7 +48,7 @@ Public Class MapaTests
     End Function
 
     <Fact>
-    Public Sub Job16_MarcadoresLineasYTabla_ConCambioDeProveedor()
+    Public Sub MarcadoresLineasYTabla_ConCambioDeProveedor()
         Dim m = Abrir()
         Ui.Run(Sub()
                    Dim marcas = Marcadores(m)
@@ -80,7 +80,7 @@ Public Class MapaTests
     End Sub
 
     <Fact>
-    Public Sub Job16_ExportarEscribeLaTabla()
+    Public Sub ExportarEscribeLaTabla()
         Dim m = Abrir()
         Dim fichero = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_posiciones.csv")
         IO.File.Delete(fichero)

@@ -2,7 +2,7 @@ Imports MivaTia
 Imports MivaTia.ModEstructura
 Imports MivaTia.ModConstantes
 
-''' <summary>Jobs 8, 9, 12, 13, 14 of the main window: date range, automatic reload, window management,
+''' <summary>The main window: date range, automatic reload, window management,
 ''' configuration (file and restart) and raw data export, with the test rows of station MMB03_A in MariaDB.</summary>
 Public Class PrincipalTests
 
@@ -90,7 +90,7 @@ Public Class PrincipalTests
     End Function
 
     <Fact>
-    Public Sub Job08_Fechas_CalendarioAvisoYUltimasHoras()
+    Public Sub Fechas_CalendarioAvisoYUltimasHoras()
         Dim f As Form1 = Nothing
         Dim i = Principal(f)
         Ui.Run(Sub()
@@ -133,7 +133,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub Job09_RecargaAutomatica_EnElTemporizador()
+    Public Sub RecargaAutomatica_EnElTemporizador()
         Dim f As Form1 = Nothing
         Dim i = Principal(f)
         Ui.Run(Sub()
@@ -164,7 +164,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub Job12_Ventanas_CascadaMosaicoListaPanelYCerrar()
+    Public Sub Ventanas_CascadaMosaicoListaPanelYCerrar()
         Dim f As Form1 = Nothing
         Dim i = Principal(f)
         Ui.Run(Sub()
@@ -210,7 +210,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub Job13_Configuracion_FicheroGuardadoYCargado()
+    Public Sub Configuracion_FicheroGuardadoYCargado()
         Dim f As Form1 = Nothing
         Dim i = Principal(f)
         Dim ruta = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_prueba.config")
@@ -261,7 +261,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub Job13_SeleccionFechasYVentanas_VuelvenTrasReiniciar()
+    Public Sub SeleccionFechasYVentanas_VuelvenTrasReiniciar()
         Dim f As Form1 = Nothing
         Principal(f)
         ' Known start: only MMB03_A saved, so it is station 0 after the restart, and no window layout.
@@ -308,7 +308,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub Job14_ExportarDatosDelSensorMarcado()
+    Public Sub ExportarDatosDelSensorMarcado()
         Dim f As Form1 = Nothing
         Dim i = Principal(f)
         Dim ruta = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_olas.csv")

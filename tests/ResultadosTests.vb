@@ -1,7 +1,7 @@
 Imports MivaTia
 Imports DevComponents.DotNetBar.SuperGrid
 
-''' <summary>Job 15: the results grid (frmSuperGridResultados) opened from Form1's btnSuperGrid.</summary>
+''' <summary>The results grid (frmSuperGridResultados) opened from Form1's btnSuperGrid.</summary>
 Public Class ResultadosTests
 
     ''' <summary>btnSuperGrid, then the station picked from btnEstaciones over the given range (with the window's
@@ -60,7 +60,7 @@ Public Class ResultadosTests
     End Sub
 
     <Fact>
-    Public Sub Job15_TablaGlobal_UnaFilaPorHora_ConCabecerasPorSensor()
+    Public Sub TablaGlobal_UnaFilaPorHora_ConCabecerasPorSensor()
         Dim f = Ui.Principal("MMB03_A", "101")
         Dim desde = Now.AddHours(-24), hasta = Now
         Dim g = AbrirConDatos(f, desde, hasta)
@@ -88,7 +88,7 @@ Public Class ResultadosTests
 
     ''' <summary>Probes numbered from the bottom up: the CTD columns still come in depth order.</summary>
     <Fact>
-    Public Sub Job15_ColumnasCTD_EnOrdenDeProfundidad_ConSondasNumeradasDesdeElFondo()
+    Public Sub ColumnasCTD_EnOrdenDeProfundidad_ConSondasNumeradasDesdeElFondo()
         Dim f = Ui.Principal("MMB03_A", "101")
         Try
             Ui.Sql("UPDATE CTD_datos SET idCTD = 3 - idIntCTD WHERE idMMB03 = 101")

@@ -88,7 +88,7 @@ Friend NotInheritable Class Ui
     End Property
 
     ''' <summary>Form1 shown (behind the licence check), with the station added through frmAddEstacion as
-    ''' the user adds it (job 5) when it is not in the station menu yet.</summary>
+    ''' the user adds it when it is not in the station menu yet.</summary>
     Public Shared Function Principal(Optional estacion As String = "", Optional clave As String = "") As MivaTia.Form1
         BaseDatos()
         Return Run(Function()

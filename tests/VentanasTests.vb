@@ -1,7 +1,7 @@
 Imports MivaTia
 Imports DevComponents.DotNetBar.Metro.ColorTables
 
-''' <summary>Jobs 17-20: station summary, desktop theme, images and viewer, messages.</summary>
+''' <summary>Station summary, desktop theme, images and viewer, messages.</summary>
 Public Class VentanasTests
 
     Private Shared Function Elemento(boton As DevComponents.DotNetBar.ButtonItem, texto As String) As Object
@@ -18,7 +18,7 @@ Public Class VentanasTests
     ' ---------------------------------------------------------------- 17: resumen de estación
 
     <Fact>
-    Public Sub Job17_ResumenDeEstacion_UltimaFilaYConfiguracion()
+    Public Sub ResumenDeEstacion_UltimaFilaYConfiguracion()
         Dim f = Ui.Principal("MMB03_A", "101")
         Ui.Run(Sub()
                    Ui.Clic(Elemento(f.btnAddEstacion, "MMB03_A"))
@@ -44,7 +44,7 @@ Public Class VentanasTests
     ' ---------------------------------------------------------------- 18: tema de escritorio
 
     <Fact>
-    Public Sub Job18_TemaElegido_AplicadoAlVolverAArrancar()
+    Public Sub TemaElegido_AplicadoAlVolverAArrancar()
         Dim f = Ui.Principal("MMB03_A", "101")
         Dim antes = Ui.Run(Function() New Object() {Ui.Ajustes.setNameColor, Ui.Ajustes.setBaseColor, Ui.Ajustes.setCanvasColor, Ui.Ajustes.setManagerStyle})
         Try
@@ -82,7 +82,7 @@ Public Class VentanasTests
     End Sub
 
     <Fact>
-    Public Sub Job18_Tradicional_SinGamaConocida_GuardaEstiloYDejaLosColores()
+    Public Sub Tradicional_SinGamaConocida_GuardaEstiloYDejaLosColores()
         Dim f = Ui.Principal("MMB03_A", "101")
         Dim antes = Ui.Run(Function() New Object() {Ui.Ajustes.setNameColor, Ui.Ajustes.setBaseColor, Ui.Ajustes.setCanvasColor, Ui.Ajustes.setManagerStyle})
         Try
@@ -113,7 +113,7 @@ Public Class VentanasTests
     ' ---------------------------------------------------------------- 19: imágenes
 
     <Fact>
-    Public Sub Job19_Imagenes_ListaVisorYGuardarJpeg()
+    Public Sub Imagenes_ListaVisorYGuardarJpeg()
         Dim f = Ui.Principal("MMB03_A", "101")
         Dim ruta = IO.Path.Combine(IO.Path.GetTempPath(), "mivatia_foto_" & Guid.NewGuid.ToString("N") & ".jpg")
         Ui.Mensajes.Clear()
@@ -163,7 +163,7 @@ Public Class VentanasTests
     End Sub
 
     <Fact>
-    Public Sub Job19_CambioDeEstacion_CierraLosVisoresDeLaAnterior()
+    Public Sub CambioDeEstacion_CierraLosVisoresDeLaAnterior()
         Dim f = Ui.Principal("MMB03_B", "102")
         Ui.Principal("MMB03_A", "101")
         Ui.Mensajes.Clear()
@@ -183,7 +183,7 @@ Public Class VentanasTests
     End Sub
 
     <Fact>
-    Public Sub Job19_DosVentanasDeImagenes_FotoCerradaSeAbreOtraVez()
+    Public Sub DosVentanasDeImagenes_FotoCerradaSeAbreOtraVez()
         Dim f = Ui.Principal("MMB03_A", "101")
         Ui.Mensajes.Clear()
         Ui.Run(Sub()
@@ -212,7 +212,7 @@ Public Class VentanasTests
     End Sub
 
     <Fact>
-    Public Sub Job19_FechaFinalAnterior_AvisaYNoLista()
+    Public Sub FechaFinalAnterior_AvisaYNoLista()
         Dim f = Ui.Principal("MMB03_A", "101")
         Ui.Mensajes.Clear()
         Ui.Run(Sub()
@@ -230,7 +230,7 @@ Public Class VentanasTests
     ' ---------------------------------------------------------------- 20: mensajes
 
     <Fact>
-    Public Sub Job20_MsgBoxOni_ContestaSiYNo()
+    Public Sub MsgBoxOni_ContestaSiYNo()
         Ui.Mensajes.Clear()
         Try
             Ui.Boton = "btnDos"
@@ -244,7 +244,7 @@ Public Class VentanasTests
     End Sub
 
     <Fact>
-    Public Sub Job20_Dialogo_BotonesIconoCierreYTextoLargo()
+    Public Sub Dialogo_BotonesIconoCierreYTextoLargo()
         Ui.Run(Sub()
                    ' OkCancel: "Aceptar" only; YesNo: "Si" and "No"; the icon's glyph and colour.
                    Dim d As New frmMetro2 With {.mvarCuerpo = "Texto", .mvarIcono = MsgBoxStyle.Critical, .mvarBtn = MsgBoxStyle.OkCancel}
