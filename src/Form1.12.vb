@@ -192,7 +192,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub btnConexion_Click(sender As Object, e As EventArgs) Handles btnConexionBBDD.Click
+    Private Sub btnConexionBBDD_Click(sender As Object, e As EventArgs) Handles btnConexionBBDD.Click
         Try
             frmSetup.ShowDialog()
         Catch ex As Exception
@@ -267,7 +267,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ButtonItem2_Click(sender As Object, e As EventArgs) Handles btnMSM.Click
+    Private Sub btnMSM_Click(sender As Object, e As EventArgs) Handles btnMSM.Click
         Process.Start("http://www.fabricante.example/")
     End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ButtonItem4_Click(sender As Object, e As EventArgs) Handles btnConfEscritorio.Click
+    Private Sub btnConfEscritorio_Click(sender As Object, e As EventArgs) Handles btnConfEscritorio.Click
         Try
             Dim frmActivo As Form = Devolver_Formulario_SiExiste(frmTemaEscritorio.Name)
 
@@ -482,7 +482,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub btnCascada_Click(sender As Object, e As EventArgs) Handles btnOrdenarCascada.Click
+    Private Sub btnOrdenarCascada_Click(sender As Object, e As EventArgs) Handles btnOrdenarCascada.Click
         Try
             Dim izquierda As Integer
             Dim superior As Integer

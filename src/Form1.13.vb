@@ -168,7 +168,7 @@ Partial Public Class Form1
 
 #End Region
 #Region "EVENTOS BARRA LATERAL"
-    Private Sub SldUltimas_ValueChanged(sender As Object, e As EventArgs) Handles sldHoras.ValueChanged
+    Private Sub sldHoras_ValueChanged(sender As Object, e As EventArgs) Handles sldHoras.ValueChanged
         Try
             ' A value of 0 means a manual date range, so the date buttons are enabled. Any other
             ' value is a count of recent hours.

@@ -172,12 +172,12 @@ Public Class frmGraf_Profundidad
         End Try
     End Sub
 
-    Private Sub frmGraf_XY_Polar_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmGraf_Profundidad_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Eliminar_FormsMDI_ListaDesplegable(Me.Text)         'Eliminamos Formulario de lista de asignacion de archivos
         Eliminar_Series_ListaSeries(Me, CType(mvarTipoGrafico, TIPO_GRAFICO))
     End Sub
 
-    Private Sub frmGraf_XY_Polar_SizeChanged(sender As Object, e As System.EventArgs) Handles MyBase.SizeChanged
+    Private Sub frmGraf_Profundidad_SizeChanged(sender As Object, e As System.EventArgs) Handles MyBase.SizeChanged
         Try
             ' Setting Size or WindowState below raises SizeChanged again; this flag stops the
             ' handler re-entering.
@@ -222,7 +222,7 @@ Public Class frmGraf_Profundidad
         End Try
     End Sub
 
-    Private Sub frmGraf_XY_Polar_ResizeEnd(sender As Object, e As System.EventArgs) Handles MyBase.ResizeEnd
+    Private Sub frmGraf_Profundidad_ResizeEnd(sender As Object, e As System.EventArgs) Handles MyBase.ResizeEnd
         Try
             ' Saves location and size only for user moves, not while properties are being applied
             ' by code.
@@ -234,7 +234,7 @@ Public Class frmGraf_Profundidad
         End Try
     End Sub
 
-    Private Sub frmGraf_XY_Polar_Move(sender As Object, e As EventArgs) Handles MyBase.Move
+    Private Sub frmGraf_Profundidad_Move(sender As Object, e As EventArgs) Handles MyBase.Move
         Try
             If Not mvarActualizandoPropiedadesPorCodigo And Form1.mvarEstablecerClavesPorCodigo = False Then
                 Call Guardar_FormsMDI_Propiedades(Me.Text, CInt(Me.Tag), mvarTipoGrafico, Me.Location, Me.Size, Me.WindowState)

@@ -16,7 +16,7 @@ Public Class frmImagenes
     Public mvarSizeAntesMinimizar As Point = New Point(840, 520)
     Public mvarPosAntesMinimizar As Point = New Point(10, 10)
 
-    Private Sub frmImagen_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub frmImagenes_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Try
 
             ' This suppresses SizeChanged while the inputs and shell are set up.
@@ -42,7 +42,7 @@ Public Class frmImagenes
             MsgBoxOni(ex.Message, vbCritical, vbOKCancel, "")
         End Try
     End Sub
-    Private Sub frmImagen_SizeChanged(sender As System.Object, e As System.EventArgs) Handles Me.SizeChanged
+    Private Sub frmImagenes_SizeChanged(sender As System.Object, e As System.EventArgs) Handles Me.SizeChanged
         Try
 
             ' This skips sizing events raised inside InitializeComponent, before the window has
@@ -290,7 +290,7 @@ Public Class frmImagenes
 
         End Try
     End Sub
-    Private Sub dgvImagenes_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvImagenes.CellDoubleClick
+    Private Sub dgvImagenes_CellDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvImagenes.CellDoubleClick
         Call Mostrar_Imagen_Visor()
     End Sub
     Private Sub Mostrar_Imagen_Visor()

@@ -386,7 +386,7 @@ Public Class frmPosicionBoyas
     ''' and moves it to 0,0. The next maximize restores the saved size. mvarActualizando blocks the
     ''' SizeChanged events raised by the Size and WindowState changes inside this handler.
     ''' </summary>
-    Private Sub frmGraf_XY_Polar_SizeChanged(sender As System.Object, e As System.EventArgs) Handles Me.SizeChanged
+    Private Sub frmPosicionBoyas_SizeChanged(sender As System.Object, e As System.EventArgs) Handles Me.SizeChanged
         Try
             If mvarActualizando Then Exit Sub
             mvarActualizando = True
@@ -433,7 +433,7 @@ Public Class frmPosicionBoyas
         Recargar_Datos_Boyas()
     End Sub
 
-    Private Sub BtnImportar_Click(sender As Object, e As EventArgs) Handles btnExportar.Click
+    Private Sub btnExportar_Click(sender As Object, e As EventArgs) Handles btnExportar.Click
         Try
             Dim openFileDialog1 As New SaveFileDialog
             openFileDialog1.Filter = "csv files (*.csv)|*.csv"

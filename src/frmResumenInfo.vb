@@ -266,7 +266,7 @@ Public Class frmResumenInfo
     ''' The minimize box is hidden while the form is minimized and shown again in any other window
     ''' state.
     ''' </summary>
-    Private Sub frmImagen_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+    Private Sub frmResumenInfo_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
 
         Try
 

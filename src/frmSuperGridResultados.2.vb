@@ -41,7 +41,7 @@ Partial Public Class frmSuperGridResultados
 
 #End Region
 
-    Private Sub frmGridResultados_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmSuperGridResultados_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         SetStyle(ControlStyles.SupportsTransparentBackColor, True)
 

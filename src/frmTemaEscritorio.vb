@@ -5,7 +5,7 @@ Imports DevComponents.DotNetBar.Metro.ColorTables
 ''' </summary>
 Public Class frmTemaEscritorio
 
-    Private Sub frmMetro01_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmTemaEscritorio_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Try
 

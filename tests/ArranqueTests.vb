@@ -58,7 +58,7 @@ Public Class ArranqueTests
             Assert.StartsWith("http://www.fabricante.example", IO.File.ReadAllText(salida).Trim)
         Else
             Assert.IsType(Of ComponentModel.Win32Exception)(fallo.InnerException)
-            Assert.Contains("ButtonItem2_Click", fallo.InnerException.StackTrace)
+            Assert.Contains("btnMSM_Click", fallo.InnerException.StackTrace)
         End If
     End Sub
 
