@@ -73,18 +73,18 @@ Partial Public Class Form1
                 For i As Integer = 0 To UBound(AuxX)
                     AuxX(i) = i
                 Next
-                Dim FechaCentral As Double = 0
+                Dim IndiceDireccion As Double = 0
 
 
                 ' Only the last reading is drawn. Example: 270.4 Mod 359 is 270.4, which becomes
                 ' index 270 when used as an index, and 359 maps to 0. A negative reading gives a
                 ' negative index, which throws and ends in the Catch below.
-                FechaCentral = VecYin(VecYin.Length - 1) Mod 359
+                IndiceDireccion = VecYin(VecYin.Length - 1) Mod 359
 
                 ReDim Preserve AuxY(Num_Muestras - 1)
                 ' The other 359 points stay 0, so the series is a single spike of radius 1 at the
                 ' direction angle.
-                AuxY(FechaCentral) = 1
+                AuxY(IndiceDireccion) = 1
 
                 If Not (IsNothing(AuxX) Or IsNothing(AuxY)) Then
 

@@ -33,22 +33,22 @@ Partial Public Class Form1
             ' A missing array returns -1, the same value returned after a caught exception.
             If IsNothing(VecIn) Then Return -1
 
-            Dim vMaximos As Double() = Eliminar_Datos_NULLs(VecIn)
+            Dim vSinNulos As Double() = Eliminar_Datos_NULLs(VecIn)
 
             ' Nothing here means no usable values remained, either all CTE_NULL or an empty input.
             ' That case is reported as CTE_NULL rather than -1.
-            If IsNothing(vMaximos) Then Return CTE_NULL
+            If IsNothing(vSinNulos) Then Return CTE_NULL
 
             Select Case Operador
                 Case "max"
-                    dbRes = vMaximos.Max
+                    dbRes = vSinNulos.Max
                 Case "min"
-                    dbRes = vMaximos.Min
+                    dbRes = vSinNulos.Min
                 ' "med" gives the arithmetic mean; the median is "mediana".
                 Case "med"
-                    dbRes = vMaximos.Average
+                    dbRes = vSinNulos.Average
                 Case "mediana"
-                    dbRes = MedianaSerie(vMaximos)
+                    dbRes = MedianaSerie(vSinNulos)
             End Select
 
             Return dbRes

@@ -251,7 +251,7 @@ Partial Public Class Form1
         'http://msdn.microsoft.com/es-es/library/aa645740(v=vs.71).aspx
         If InvokeRequired Then
             'Llamar con un delegado._ cuando accede por invoke. Salto de aquí a FuncionDelegada, para evitar los errores de Subprocesos cruzados
-            Dim d As New Delegate_Actualizar_FechaFin(AddressOf Actualizar_FechaIni)
+            Dim d As New Delegate_Actualizar_FechaIni(AddressOf Actualizar_FechaIni)
             Invoke(d, New Object() {FechaIn})
 
         Else

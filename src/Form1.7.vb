@@ -23,8 +23,8 @@ Partial Public Class Form1
             Dim ActualizadoNodo As Boolean = False
             Dim Grafica_Profundidad As frmGraf_Profundidad = Nothing
             Dim Series_Anteriores As New SortedList
-            Dim ArrayUMBRAL_SUPERIOR As Double() = New Double() {}
-            Dim ArrayUMBRAL_INFERIOR As Double() = New Double() {}
+            Dim ArrayProfundidades As Double() = New Double() {}
+            Dim ArrayValores As Double() = New Double() {}
 
             For Q As Integer = 0 To EstacionMMB03.Length - 1
 
@@ -44,8 +44,8 @@ Partial Public Class Form1
 
                 ' Emptied per station so a station with no readings cannot keep depths from the
                 ' previous station.
-                ReDim ArrayUMBRAL_SUPERIOR(-1)
-                ReDim ArrayUMBRAL_INFERIOR(-1)
+                ReDim ArrayProfundidades(-1)
+                ReDim ArrayValores(-1)
 
                 'Tree CTD
                 Dim NodoInst As String = CStr(Q) + "_CTD_Instantaneas"
@@ -60,7 +60,7 @@ Partial Public Class Form1
                             Dim Titulo_Ventana As String
                             Dim CabeceraSerie As String
                             Dim ExisteVentana As Boolean
-                            Dim MiCommand As MySqlDataAdapter
+                            Dim MiAdaptador As MySqlDataAdapter
 
                             'Buscamos la fecha mas a la derecha para pintar la instantanea.
 
@@ -69,8 +69,8 @@ Partial Public Class Form1
                                 ' with future timestamps are ignored.
                                 Dim sqlFecha1 = "SELECT MAX(datetimeCTD) AS datetimeCTD FROM CTD_datos WHERE idMMB03 = " + CStr(EstacionMMB03(Q).MMB03_ID) + " AND datetimeCTD <= '" + Format(Now, formato_fechahora_sql) + "'"
 
-                                MiCommand = New MySqlDataAdapter
-                                If ObtenerTabla(sqlFecha1, MiCommand, Tabla_Perfiles_OUT) Then
+                                MiAdaptador = New MySqlDataAdapter
+                                If ObtenerTabla(sqlFecha1, MiAdaptador, Tabla_Perfiles_OUT) Then
                                     If Not IsNothing(Tabla_Perfiles_OUT) AndAlso Tabla_Perfiles_OUT.Rows.Count > 0 Then
                                         If Not IsDBNull(Tabla_Perfiles_OUT.Rows(0)("datetimeCTD")) Then
 
@@ -120,16 +120,16 @@ Partial Public Class Form1
 " FROM CTD_datos " &
 "WHERE idCTD = 0 AND idMMB03 = " + CStr(EstacionMMB03(Q).MMB03_ID) + " AND @fecha1 <= datetimeCTD AND datetimeCTD <= @fecha2 ORDER BY datetimeCTD DESC LIMIT 1) "
 
-                                                MiCommand = New MySqlDataAdapter
-                                                If ObtenerTabla_EntreFechas(sqlCTD_Datos_NO_TIME, MiCommand, mTable_CTD_Datos_Instantaneas, Fecha1, Fecha2) Then
+                                                MiAdaptador = New MySqlDataAdapter
+                                                If ObtenerTabla_EntreFechas(sqlCTD_Datos_NO_TIME, MiAdaptador, mTable_CTD_Datos_Instantaneas, Fecha1, Fecha2) Then
                                                     If Not IsNothing(mTable_CTD_Datos_Instantaneas) Then
                                                         If mTable_CTD_Datos_Instantaneas.Rows.Count > 0 Then
 
                                                             'redefinimos el eje de profundidad
-                                                            ReDim ArrayUMBRAL_SUPERIOR(mTable_CTD_Datos_Instantaneas.Rows.Count - 1)
+                                                            ReDim ArrayProfundidades(mTable_CTD_Datos_Instantaneas.Rows.Count - 1)
 
                                                             For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                                                ArrayUMBRAL_SUPERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("profundidadCTD"))
+                                                                ArrayProfundidades(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("profundidadCTD"))
 
                                                                 ' Specific conductance corrects conductivity to 25
                                                                 ' degrees at 2% per degree. At -25 degrees the
@@ -170,13 +170,13 @@ Partial Public Class Form1
                                 End If
                             End If
 
-                            If IsNothing(ArrayUMBRAL_SUPERIOR) Then
+                            If IsNothing(ArrayProfundidades) Then
                                 Exit Sub
                             End If
 
                             ' The values array is sized to the row count so that value YY belongs
                             ' to depth YY. With no rows both arrays stay empty.
-                            ReDim ArrayUMBRAL_INFERIOR(mTable_CTD_Datos_Instantaneas.Rows.Count - 1)
+                            ReDim ArrayValores(mTable_CTD_Datos_Instantaneas.Rows.Count - 1)
 
                             Dim Variable As String
                             ' The variable code is the fourth underscore-separated part of the
@@ -193,28 +193,28 @@ Partial Public Class Form1
                                     VariableType_Orden_En_Options = 1
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("temperaturaCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("temperaturaCTD"))
                                     Next
 
                                 Case "cond"
                                     VariableType_Orden_En_Options = 2
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("conductividadCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("conductividadCTD"))
                                     Next
 
                                 Case "condesp"
                                     VariableType_Orden_En_Options = 3
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("condespecificaCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("condespecificaCTD"))
                                     Next
 
                                 Case "pres"
                                     VariableType_Orden_En_Options = 4
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("presionCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("presionCTD"))
                                     Next
 
                                 Case "oxi"
@@ -222,21 +222,21 @@ Partial Public Class Form1
                                     VariableType_Orden_En_Options = 5
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("oxigenoCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("oxigenoCTD"))
                                     Next
 
                                 Case "sal"
                                     VariableType_Orden_En_Options = 6
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("salinidadCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("salinidadCTD"))
                                     Next
 
                                 Case "vel"
                                     VariableType_Orden_En_Options = 7
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
-                                        ArrayUMBRAL_INFERIOR(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("velocidadCTD"))
+                                        ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("velocidadCTD"))
                                     Next
 
                             End Select
@@ -263,7 +263,7 @@ Partial Public Class Form1
 
                                     Grafica_Profundidad = CType(Crear_Formulario(Q, Titulo_Ventana, TIPO_GRAFICO.Profundidad, CStr(EstacionMMB03(Q).MMB03_ID), 2, VariableType_Orden_En_Options, -1D), frmGraf_Profundidad)
 
-                                    If Not IsNothing(Grafica_Profundidad) AndAlso Mostrar_Datos_Serie_Instantanea(Grafica_Profundidad, TIPO_GRAFICO.Profundidad, CabeceraSerie, NODO.text & " (" & dTitulo_Eje_Y & ")", ArrayUMBRAL_INFERIOR, ArrayUMBRAL_SUPERIOR, Fecha_Instantanea, mTable_CTD_Datos_Instantaneas, Variable) Then
+                                    If Not IsNothing(Grafica_Profundidad) AndAlso Mostrar_Datos_Serie_Instantanea(Grafica_Profundidad, TIPO_GRAFICO.Profundidad, CabeceraSerie, NODO.text & " (" & dTitulo_Eje_Y & ")", ArrayValores, ArrayProfundidades, Fecha_Instantanea, mTable_CTD_Datos_Instantaneas, Variable) Then
 
                                         ' Keyed by node name so a repeated refresh does not add
                                         ' the same series twice. The value holds title, series

@@ -46,7 +46,7 @@ Partial Public Class Form1
                 IncremPorColumna = 13.5 / EstacionMMB03.Count
             End If
 
-            Dim Radio As Boolean = False
+            Dim ActualizadoNodo As Boolean = False
             Dim IdEstacion As String = ""
             Dim TipoSerie As String = ""
             Dim CodigoSensor As String = ""
@@ -460,7 +460,7 @@ Partial Public Class Form1
                                             NombreSerie = nodos(0).Text
                                         End If
 
-                                        Dim EsParaGraficar As Boolean = Existe_Formulario(TituloNuevoGrafico, Nothing)
+                                        Dim ExisteVentana As Boolean = Existe_Formulario(TituloNuevoGrafico, Nothing)
                                         Dim ActualizarTodoElGrafico As Boolean = False
 
                                         ' NombreNodo may name a child of a chart node. Cutting off
@@ -480,12 +480,12 @@ Partial Public Class Form1
                                         ' above, is refreshed.
                                         If NombreNodo = "" Or NombreNodo = NombreGrafico Or ActualizarTodoElGrafico = True Then
                                             If NombreNodo = NombreGrafico Or ActualizarTodoElGrafico = True Then
-                                                ' Radio is never reset. Once a targeted chart has
+                                                ' ActualizadoNodo is never reset. Once a targeted chart has
                                                 ' been handled, every nested loop exits after its
                                                 ' first pass, for this station and for all later
                                                 ' ones. The per-station closing steps after the
                                                 ' loops still run.
-                                                Radio = True
+                                                ActualizadoNodo = True
                                             End If
                                             Dim AunNoAgregado As Boolean = True
                                             'Llamada al Sub que imprime los datos.
@@ -510,7 +510,7 @@ Partial Public Class Form1
                                                         series.Add(nodos(0).Name, {TituloNuevoGrafico, NombreSerie, ProfundidadSensor, TipoGrafico})
                                                     End If
                                                 End If
-                                            ElseIf EsParaGraficar = True Then
+                                            ElseIf ExisteVentana = True Then
                                                 'Desabilita la serie
                                                 NewGraf = Crear_Formulario(j, TituloNuevoGrafico, TipoGrafico, "", -1, -1, -1)
 
@@ -559,23 +559,23 @@ Partial Public Class Form1
                                                     End If
                                                 End If
                                             Next
-                                            If Radio Then
+                                            If ActualizadoNodo Then
                                                 Exit For
                                             End If
                                         End If
 
                                     End If
-                                    If Radio Then
+                                    If ActualizadoNodo Then
                                         Exit For
                                     End If
                                 Next
-                                If Radio Then
+                                If ActualizadoNodo Then
                                     Exit For
                                 End If
                             Next
                         End If
                     End If
-                    If Radio Then
+                    If ActualizadoNodo Then
                         Exit For
                     End If
                 Next

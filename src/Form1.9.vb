@@ -227,7 +227,7 @@ Partial Public Class Form1
                                          ByVal IncluirEnGrid As Boolean, _
                                          ByVal IndNivel As Integer, _
                                          Optional ByVal ParametroFijoEnTiempo As Boolean = False) As Boolean
-        Dim result As Boolean = False
+        Dim EsSerieNueva As Boolean = False
 
         Try
             Dim blnGraficar_OK As Boolean = False
@@ -238,10 +238,10 @@ Partial Public Class Form1
             frmIn.mvarTipoGrafico = Tipo_Grafico
 
             If Tipo_Grafico = TIPO_GRAFICO.Cartesiano Then
-                blnGraficar_OK = Graficar_Formato_XY(frmIn, NomSerie, TituloY, VecXin, VecYin, result, IndNivel, ParametroFijoEnTiempo)
+                blnGraficar_OK = Graficar_Formato_XY(frmIn, NomSerie, TituloY, VecXin, VecYin, EsSerieNueva, IndNivel, ParametroFijoEnTiempo)
                 If blnGraficar_OK = False Then Return blnGraficar_OK
             ElseIf Tipo_Grafico = TIPO_GRAFICO.Polar Then
-                blnGraficar_OK = Graficar_Formato_Direccion(frmIn, NomSerie, TituloY, VecXin, VecYin, result, IndNivel, ParametroFijoEnTiempo)
+                blnGraficar_OK = Graficar_Formato_Direccion(frmIn, NomSerie, TituloY, VecXin, VecYin, EsSerieNueva, IndNivel, ParametroFijoEnTiempo)
                 If blnGraficar_OK = False Then Return blnGraficar_OK
             End If
 
@@ -261,10 +261,10 @@ Partial Public Class Form1
 
             End If
 
-            Return result
+            Return EsSerieNueva
         Catch ex As Exception
             ModMsgBox.MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
-            Return result
+            Return EsSerieNueva
         End Try
 
     End Function

@@ -401,17 +401,17 @@ Public Class frmGraf_Profundidad
                 ' importer reads these as infSerie(0) to (4), and the X and Y lines as (5) and
                 ' (6).
                 recopMSM = recopMSM & Series.Name & vbNewLine & Series.ChartType & vbNewLine & Chart1.ChartAreas(0).AxisY.Title & vbNewLine & mvarTipoGrafico & vbNewLine & (CInt(Series.ChartArea.Replace("ChartArea", "")) - 1) & vbNewLine
-                Dim tmpLine1 As String = ""
-                Dim tmpLine2 As String = ""
+                Dim lineaX As String = ""
+                Dim lineaY As String = ""
                 For ipx As Integer = 0 To Series.Points.Count - 1      'Recorremos todos los puntos de la serie
-                    tmpLine1 = tmpLine1 & Series.Points.Item(ipx).XValue & Chr(9)
-                    tmpLine2 = tmpLine2 & Series.Points.Item(ipx).YValues(0) & Chr(9)
+                    lineaX = lineaX & Series.Points.Item(ipx).XValue & Chr(9)
+                    lineaY = lineaY & Series.Points.Item(ipx).YValues(0) & Chr(9)
                 Next
                 ' Drops the trailing tab, so three points give "x1<TAB>x2<TAB>x3".
-                tmpLine1 = (Mid(tmpLine1, 1, tmpLine1.Length - 1))
-                tmpLine2 = (Mid(tmpLine2, 1, tmpLine2.Length - 1))
-                recopTXT = recopTXT & tmpLine1 & vbNewLine & tmpLine2 & vbNewLine & vbNewLine
-                recopMSM = recopMSM & tmpLine1 & vbNewLine & tmpLine2 & "[##SERIE##]"
+                lineaX = (Mid(lineaX, 1, lineaX.Length - 1))
+                lineaY = (Mid(lineaY, 1, lineaY.Length - 1))
+                recopTXT = recopTXT & lineaX & vbNewLine & lineaY & vbNewLine & vbNewLine
+                recopMSM = recopMSM & lineaX & vbNewLine & lineaY & "[##SERIE##]"
             Next
             ' 11 is the length of "[##SERIE##]". Removing the last separator keeps Split on import
             ' from returning an empty final series.
@@ -488,7 +488,7 @@ Public Class frmGraf_Profundidad
             mvarTipoGrafico = CInt(sBloques(5))
 
             'Bloque 6 - Datos de las series
-            Dim sCarro() As String = Split(sBloques(6), "[##SERIE##]")
+            Dim sSeries() As String = Split(sBloques(6), "[##SERIE##]")
             Dim bPrimera As Boolean = True
             Dim lincont As Integer = 1
             Dim nomFicheroImportado As String = ""
@@ -508,22 +508,22 @@ Public Class frmGraf_Profundidad
             Me.Visible = False
             Dim arrX() As Double
             Dim arrY() As Double
-            For ipr As Integer = 0 To sCarro.Count - 1
-                Dim infSerie() As String = Split(sCarro(ipr), vbNewLine)        'Cabecera, 1-nomSerie       2-TipoGrafica   3-TituloY  4-TipoGrafico  5-chartArea   in30() -> X  in31() -> Y
+            For ipr As Integer = 0 To sSeries.Count - 1
+                Dim infSerie() As String = Split(sSeries(ipr), vbNewLine)        'Cabecera, 1-nomSerie       2-TipoGrafica   3-TituloY  4-TipoGrafico  5-chartArea   sValoresX() -> X  sValoresY() -> Y
                 'infSerie(3) = tipo de grafico, donde 2 es de profundidad
                 Dim tipoGraf As Integer = CInt(infSerie(3))
                 Dim idChartArea As Integer = CInt(infSerie(4))
-                Dim in32() As String = Split(CorreccionDecimal(infSerie(5)), Chr(9))
-                Dim in33() As String = Split(CorreccionDecimal(infSerie(6)), Chr(9))
+                Dim sValoresX() As String = Split(CorreccionDecimal(infSerie(5)), Chr(9))
+                Dim sValoresY() As String = Split(CorreccionDecimal(infSerie(6)), Chr(9))
 
                 If tipoGraf = 2 Then
                     ' Resized to this series' point count, and every index is overwritten, so
                     ' values from an earlier series never remain. The Y line needs at least as
                     ' many values as the X line, or the catch ends the import.
-                    ReDim Preserve arrX(in32.Length - 1), arrY(in32.Length - 1)
-                    For ipx As Integer = 0 To in32.Length - 1
-                        arrX(ipx) = CDbl(in32(ipx))
-                        arrY(ipx) = CDbl(in33(ipx))
+                    ReDim Preserve arrX(sValoresX.Length - 1), arrY(sValoresX.Length - 1)
+                    For ipx As Integer = 0 To sValoresX.Length - 1
+                        arrX(ipx) = CDbl(sValoresX(ipx))
+                        arrY(ipx) = CDbl(sValoresY(ipx))
                     Next
                     Call Form1.Graficar_Formato_Profundidad(Me, infSerie(0), infSerie(2), arrX, arrY)
                 End If
@@ -540,8 +540,8 @@ Public Class frmGraf_Profundidad
 
             'Bloque 7 - Datos en el grid
             Dim infRejilla As String = sBloques(7)
-            Dim sCaracter() As String = Split(infRejilla, vbNewLine)
-            Dim itemCab() As String = Split(sCaracter(0), vbTab)
+            Dim sLineas() As String = Split(infRejilla, vbNewLine)
+            Dim itemCab() As String = Split(sLineas(0), vbTab)
 
 
             ' The time column is added by code, so header entry 0 is skipped in the loop below.
@@ -554,8 +554,8 @@ Public Class frmGraf_Profundidad
                     dgvResultados.Columns.Add(itemCab(icont1), itemCab(icont1))
                 End If
             Next
-            For icont1 As Integer = 1 To sCaracter.Count - 1             'Aqui estamos en la segunda linea del rejilla, pues la 0 es la cabecera ---> VBTab estamos en los valores . . .
-                Dim valores() As String = Split(sCaracter(icont1), vbTab)
+            For icont1 As Integer = 1 To sLineas.Count - 1             'Aqui estamos en la segunda linea del rejilla, pues la 0 es la cabecera ---> VBTab estamos en los valores . . .
+                Dim valores() As String = Split(sLineas(icont1), vbTab)
                 ' One row per line; the export removed the final line break, so no blank row is
                 ' added at the end.
                 dgvResultados.Rows.Add(1)        'Primero, meto una fila

@@ -153,7 +153,7 @@ Module ModComandosSQL
         End Try
     End Function
 
-    Public Function EjecutarInstruccionSQLentrefechasInoDB(ByVal OrdenSQL As String, ByVal fecha_inicial As Date, ByVal fecha_final As Date) As Boolean
+    Public Function EjecutarInstruccionSQLentrefechasInnoDB(ByVal OrdenSQL As String, ByVal fecha_inicial As Date, ByVal fecha_final As Date) As Boolean
         Dim conexionSQL As MySql.Data.MySqlClient.MySqlConnection
         Try
             conexionSQL = New MySql.Data.MySqlClient.MySqlConnection(RUTA)
@@ -196,7 +196,7 @@ Module ModComandosSQL
             Return False
         End Try
     End Function
-    Public Function EjecutarInstruccionSQLentrefechas1parametro(ByVal OrdenSQL As String, ByVal fecha_inicial As Date, ByVal fecha_final As Date, ByVal parametro3 As String) As Boolean
+    Public Function EjecutarInstruccionSQLentrefechas1parametro(ByVal OrdenSQL As String, ByVal fecha_inicial As Date, ByVal fecha_final As Date, ByVal parametro1 As String) As Boolean
         Dim conexionSQL As MySql.Data.MySqlClient.MySqlConnection
         Try
             conexionSQL = New MySql.Data.MySqlClient.MySqlConnection(RUTA)
@@ -207,7 +207,7 @@ Module ModComandosSQL
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
             comando1.Parameters("@fecha2").Value = fecha_final
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@parametro1", MySqlDbType.String))
-            comando1.Parameters("@parametro1").Value = parametro3
+            comando1.Parameters("@parametro1").Value = parametro1
             comando1.CommandTimeout = TIEMPO_ESPERA
             comando1.ExecuteNonQuery()
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()

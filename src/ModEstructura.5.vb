@@ -97,7 +97,7 @@ Partial Module ModEstructura
 
                 If IsNothing(FechaHora) OrElse FechaHora.Length = 0 Then Return
 
-                Dim In0 As Integer
+                Dim Index As Integer
                 Dim TamActual As Integer
 
                 ' Only the last reading needs checking. If it is before FechaIn, every reading
@@ -105,35 +105,35 @@ Partial Module ModEstructura
                 If FechaHora(FechaHora.Length - 1) < FechaIn Then
                     Inicializar()
                 Else
-                    In0 = -1
+                    Index = -1
                     For i As Integer = 0 To ts.Length - 1
                         If FechaHora(i) < FechaIn Then
-                            In0 = i
+                            Index = i
                         Else
                             Exit For
                         End If
                     Next
 
-                    If In0 >= 0 Then
-                        ' In0 turns from the last dropped index into the count dropped. With six
-                        ' readings and the first two before FechaIn, In0 becomes 2 and TamActual
+                    If Index >= 0 Then
+                        ' Index turns from the last dropped index into the count dropped. With six
+                        ' readings and the first two before FechaIn, Index becomes 2 and TamActual
                         ' 4. Slots 2 to 5 then move to 0 to 3 and the upper bound becomes 3.
-                        In0 += 1
-                        TamActual = ts.Length - In0
+                        Index += 1
+                        TamActual = ts.Length - Index
 
-                        Array.Copy(ts, In0, ts, 0, TamActual)
-                        Array.Copy(FechaHora, In0, FechaHora, 0, TamActual)
-                        Array.Copy(Velocidad_Z, In0, Velocidad_Z, 0, TamActual)
-                        Array.Copy(Velocidad, In0, Velocidad, 0, TamActual)
-                        Array.Copy(Direccion, In0, Direccion, 0, TamActual)
-                        Array.Copy(Amplitud, In0, Amplitud, 0, TamActual)
-                        Array.Copy(Correlacion, In0, Correlacion, 0, TamActual)
-                        Array.Copy(Amplitud_Beam1, In0, Amplitud_Beam1, 0, TamActual)
-                        Array.Copy(Amplitud_Beam2, In0, Amplitud_Beam2, 0, TamActual)
-                        Array.Copy(Amplitud_Beam3, In0, Amplitud_Beam3, 0, TamActual)
-                        Array.Copy(Correlacion_Beam1, In0, Correlacion_Beam1, 0, TamActual)
-                        Array.Copy(Correlacion_Beam2, In0, Correlacion_Beam2, 0, TamActual)
-                        Array.Copy(Correlacion_Beam3, In0, Correlacion_Beam3, 0, TamActual)
+                        Array.Copy(ts, Index, ts, 0, TamActual)
+                        Array.Copy(FechaHora, Index, FechaHora, 0, TamActual)
+                        Array.Copy(Velocidad_Z, Index, Velocidad_Z, 0, TamActual)
+                        Array.Copy(Velocidad, Index, Velocidad, 0, TamActual)
+                        Array.Copy(Direccion, Index, Direccion, 0, TamActual)
+                        Array.Copy(Amplitud, Index, Amplitud, 0, TamActual)
+                        Array.Copy(Correlacion, Index, Correlacion, 0, TamActual)
+                        Array.Copy(Amplitud_Beam1, Index, Amplitud_Beam1, 0, TamActual)
+                        Array.Copy(Amplitud_Beam2, Index, Amplitud_Beam2, 0, TamActual)
+                        Array.Copy(Amplitud_Beam3, Index, Amplitud_Beam3, 0, TamActual)
+                        Array.Copy(Correlacion_Beam1, Index, Correlacion_Beam1, 0, TamActual)
+                        Array.Copy(Correlacion_Beam2, Index, Correlacion_Beam2, 0, TamActual)
+                        Array.Copy(Correlacion_Beam3, Index, Correlacion_Beam3, 0, TamActual)
 
                         ' TamActual is at least 1 here because the last reading was not before
                         ' FechaIn, so the new upper bound is never negative.
@@ -154,29 +154,29 @@ Partial Module ModEstructura
             Try
                 If IsNothing(FechaHora) OrElse FechaHora.Length = 0 Then Return
 
-                Dim In0 As Integer
+                Dim Index As Integer
 
                 If FechaHora(0) > FechaIn Then
                     Inicializar()
                 Else
-                    ' Starting at ts.Length means that, when no reading is after FechaIn, In0-1 is
+                    ' Starting at ts.Length means that, when no reading is after FechaIn, Index-1 is
                     ' the current upper bound and nothing is resized.
-                    In0 = ts.Length
+                    Index = ts.Length
                     For i As Integer = ts.Length - 1 To 0 Step -1
                         If FechaHora(i) > FechaIn Then
-                            In0 = i
+                            Index = i
                         Else
                             Exit For
                         End If
                     Next
 
-                    ' In0 is now the last kept index. With six readings and the last two after
+                    ' Index is now the last kept index. With six readings and the last two after
                     ' FechaIn, the scan leaves 4, this gives 3, and the arrays keep four slots. It
                     ' is at least 0 because the first reading is not after FechaIn.
-                    In0 -= 1
+                    Index -= 1
 
-                    If In0 < (ts.Length - 1) Then
-                        Redimensionar(In0)
+                    If Index < (ts.Length - 1) Then
+                        Redimensionar(Index)
                     End If
 
                 End If
@@ -300,34 +300,34 @@ Partial Module ModEstructura
 
                 If IsNothing(FechaHora) OrElse FechaHora.Length = 0 Then Return
 
-                Dim In0 As Integer
+                Dim Index As Integer
                 Dim TamActual As Integer
 
                 If FechaHora(FechaHora.Length - 1) < FechaIn Then
                     Inicializar()
                 Else
-                    In0 = -1
+                    Index = -1
                     For i As Integer = 0 To ts.Length - 1
                         If FechaHora(i) < FechaIn Then
-                            In0 = i
+                            Index = i
                         Else
                             Exit For
                         End If
                     Next
 
-                    If In0 >= 0 Then
-                        In0 += 1
-                        TamActual = ts.Length - In0
+                    If Index >= 0 Then
+                        Index += 1
+                        TamActual = ts.Length - Index
 
-                        Array.Copy(ts, In0, ts, 0, TamActual)
-                        Array.Copy(FechaHora, In0, FechaHora, 0, TamActual)
-                        Array.Copy(Temperatura, In0, Temperatura, 0, TamActual)
-                        Array.Copy(Conductividad, In0, Conductividad, 0, TamActual)
-                        Array.Copy(ConductividadEsp, In0, ConductividadEsp, 0, TamActual)
-                        Array.Copy(Presion, In0, Presion, 0, TamActual)
-                        Array.Copy(Oxigeno, In0, Oxigeno, 0, TamActual)
-                        Array.Copy(Salinidad, In0, Salinidad, 0, TamActual)
-                        Array.Copy(VelSonido, In0, VelSonido, 0, TamActual)
+                        Array.Copy(ts, Index, ts, 0, TamActual)
+                        Array.Copy(FechaHora, Index, FechaHora, 0, TamActual)
+                        Array.Copy(Temperatura, Index, Temperatura, 0, TamActual)
+                        Array.Copy(Conductividad, Index, Conductividad, 0, TamActual)
+                        Array.Copy(ConductividadEsp, Index, ConductividadEsp, 0, TamActual)
+                        Array.Copy(Presion, Index, Presion, 0, TamActual)
+                        Array.Copy(Oxigeno, Index, Oxigeno, 0, TamActual)
+                        Array.Copy(Salinidad, Index, Salinidad, 0, TamActual)
+                        Array.Copy(VelSonido, Index, VelSonido, 0, TamActual)
                         ' Converts the count into an upper bound for the ReDim below. Four
                         ' remaining readings give 3.
                         TamActual -= 1
@@ -352,24 +352,24 @@ Partial Module ModEstructura
             Try
                 If IsNothing(FechaHora) OrElse FechaHora.Length = 0 Then Return
 
-                Dim In0 As Integer
+                Dim Index As Integer
 
                 If FechaHora(0) > FechaIn Then
                     Inicializar()
                 Else
-                    In0 = ts.Length
+                    Index = ts.Length
                     For i As Integer = ts.Length - 1 To 0 Step -1
                         If FechaHora(i) > FechaIn Then
-                            In0 = i
+                            Index = i
                         Else
                             Exit For
                         End If
                     Next
 
-                    In0 -= 1
+                    Index -= 1
 
-                    If In0 < (ts.Length - 1) Then
-                        Redimensionar(In0)
+                    If Index < (ts.Length - 1) Then
+                        Redimensionar(Index)
                     End If
 
                 End If

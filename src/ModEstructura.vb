@@ -244,12 +244,12 @@ Partial Module ModEstructura
                         If Not IsNothing(lstSensorIn.Item(CTE_SENSOR)) Then
                             ' Walks backwards so RemoveAt does not shift the positions still to be
                             ' visited.
-                            For MMB03 As Object = lstSensorIn(CTE_SENSOR).Count - 1 To 0 Step -1
+                            For indCapa As Object = lstSensorIn(CTE_SENSOR).Count - 1 To 0 Step -1
                                 ' ToString follows the current culture, so a Spanish depth of 12,5
                                 ' becomes "12.5"; DataTable.Select expressions only accept a dot
                                 ' as decimal separator.
-                                If dt.Select("Altura = " & lstSensorIn(CTE_SENSOR).Keys(MMB03).ToString.Replace(",", ".")).Count = 0 Then
-                                    lstSensorIn(CTE_SENSOR).RemoveAt(MMB03)
+                                If dt.Select("Altura = " & lstSensorIn(CTE_SENSOR).Keys(indCapa).ToString.Replace(",", ".")).Count = 0 Then
+                                    lstSensorIn(CTE_SENSOR).RemoveAt(indCapa)
                                 End If
                             Next
                         End If
@@ -320,8 +320,8 @@ Partial Module ModEstructura
                     If Not IsNothing(lstSensorIn) Then
                         If Not IsNothing(lstSensorIn.Item(CTE_SENSOR)) Then
                             'Se eliminan las capas de las variables seleccionadas que ya no tienen datos
-                            For MMB03 As Object = lstSensorIn(CTE_SENSOR).Count - 1 To 0 Step -1
-                                lstSensorIn(CTE_SENSOR).RemoveAt(MMB03)
+                            For indCapa As Object = lstSensorIn(CTE_SENSOR).Count - 1 To 0 Step -1
+                                lstSensorIn(CTE_SENSOR).RemoveAt(indCapa)
                             Next
                             If lstSensorIn(CTE_SENSOR).count = 0 Then
                                 lstSensorIn(CTE_SENSOR) = Nothing

@@ -445,22 +445,22 @@ Public Class frmGraf_XY_Polar
                 Dim infSerie() As String = Split(strSerie, vbNewLine)        '0-nomSerie 1-TipoGrafica 2-TituloY 3-TipoGrafico 4-chartArea 5-X 6-Y
                 If infSerie.Length < 7 OrElse infSerie(5) = "" Then Continue For       'Serie sin puntos
                 Dim idChartArea As Integer = CInt(infSerie(4))
-                Dim in32() As String = Split(CorreccionDecimal(infSerie(5)), Chr(9))
-                Dim in33() As String = Split(CorreccionDecimal(infSerie(6)), Chr(9))
+                Dim sValoresX() As String = Split(CorreccionDecimal(infSerie(5)), Chr(9))
+                Dim sValoresY() As String = Split(CorreccionDecimal(infSerie(6)), Chr(9))
 
                 If CInt(infSerie(3)) = TIPO_GRAFICO.Polar Then
                     ' The export holds the 360-point spike: the direction is the X of the point whose Y is 1.
                     Dim direccion As Double = 0
-                    For ipx As Integer = 0 To in32.Length - 1
-                        If CDbl(in33(ipx)) = 1 Then direccion = CDbl(in32(ipx))
+                    For ipx As Integer = 0 To sValoresX.Length - 1
+                        If CDbl(sValoresY(ipx)) = 1 Then direccion = CDbl(sValoresX(ipx))
                     Next
                     Call Form1.Graficar_Formato_Direccion(Me, infSerie(0), infSerie(2), {Now}, {direccion}, dummy, idChartArea)
                 Else
-                    Dim arrX(in32.Length - 1) As Date
-                    Dim arrY(in32.Length - 1) As Double
-                    For ipx As Integer = 0 To in32.Length - 1
-                        arrX(ipx) = Date.FromOADate(CDbl(in32(ipx)))
-                        arrY(ipx) = CDbl(in33(ipx))
+                    Dim arrX(sValoresX.Length - 1) As Date
+                    Dim arrY(sValoresX.Length - 1) As Double
+                    For ipx As Integer = 0 To sValoresX.Length - 1
+                        arrX(ipx) = Date.FromOADate(CDbl(sValoresX(ipx)))
+                        arrY(ipx) = CDbl(sValoresY(ipx))
                     Next
                     Call Form1.Graficar_Formato_XY(Me, infSerie(0), infSerie(2), arrX, arrY, dummy, idChartArea, False)
                 End If

@@ -131,14 +131,14 @@ Public Class frmImagenes
                 " ORDER BY datetimeIMG"
             ' Seconds are dropped because the inputs only show hours and minutes. Values set from
             ' Now() still carry seconds.
-            Dim fecha9 As DateTime = New DateTime(dtiInicio.Value.Year, dtiInicio.Value.Month, dtiInicio.Value.Day, dtiInicio.Value.Hour, dtiInicio.Value.Minute, 0)
+            Dim fechaIni As DateTime = New DateTime(dtiInicio.Value.Year, dtiInicio.Value.Month, dtiInicio.Value.Day, dtiInicio.Value.Hour, dtiInicio.Value.Minute, 0)
             ' The end is padded to second 59 so the whole final minute counts, while the start is
             ' cut to second 0. For example, 10:00 to 10:15 queries 10:00:00 to 10:15:59.
-            Dim fecha0 As DateTime = New DateTime(dtiFin.Value.Year, dtiFin.Value.Month, dtiFin.Value.Day, dtiFin.Value.Hour, dtiFin.Value.Minute, 59)
+            Dim fechaFin As DateTime = New DateTime(dtiFin.Value.Year, dtiFin.Value.Month, dtiFin.Value.Day, dtiFin.Value.Hour, dtiFin.Value.Minute, 59)
             Dim da As New MySql.Data.MySqlClient.MySqlDataAdapter
             ' The grid is refilled only when the fetch reports success. Otherwise the previous
             ' rows stay.
-            If ObtenerTabla_EntreFechas(SQLstring, da, tablaIMG, fecha9, fecha0) Then
+            If ObtenerTabla_EntreFechas(SQLstring, da, tablaIMG, fechaIni, fechaFin) Then
                 Rellenar_dgvImagenes(tablaIMG)
             End If
             Me.Cursor = Cursors.Default
@@ -299,7 +299,7 @@ Public Class frmImagenes
             Dim iRow As Integer = dgvImagenes.CurrentRow.Index
             ' Only the thumbnail column, whose header contains "Imagen", opens the viewer.
             If InStr(dgvImagenes.Columns(iCol).HeaderText, "Imagen") > 0 Then
-                Dim pbx As Image = dgvImagenes.Item("cImg", iRow).Value
+                Dim imgFoto As Image = dgvImagenes.Item("cImg", iRow).Value
                 ' The title is how the window is identified. It is matched here to reuse an open
                 ' window, and it is searched for "Foto: " when closing. The row number keeps apart
                 ' photos with the same minute and direction.
@@ -319,12 +319,12 @@ Public Class frmImagenes
                 otraVentana.Show()
                 ' The window is sized after Show. The 16 and 38 add room for the border and
                 ' caption around the full-size picture.
-                otraVentana.Width = pbx.Width + 16
-                otraVentana.Height = pbx.Height + 38
+                otraVentana.Width = imgFoto.Width + 16
+                otraVentana.Height = imgFoto.Height + 38
                 ' AutoSize first makes the box match the picture. Zoom then scales it with the
                 ' window.
                 otraVentana.pbox.SizeMode = PictureBoxSizeMode.AutoSize
-                otraVentana.pbox.Image = pbx
+                otraVentana.pbox.Image = imgFoto
                 otraVentana.pbox.SizeMode = PictureBoxSizeMode.Zoom
                 otraVentana.pbox.Visible = True
                 Call Incluir_FormsMDI_ListaDesplegable(otraVentana.Text)

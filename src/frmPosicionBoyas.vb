@@ -138,7 +138,7 @@ Public Class frmPosicionBoyas
                             ' Centres are looked up by the alias text, so the alias in the
                             ' settings must match the station alias exactly.
                             If lstCentroLatitudes.ContainsKey(dt.Rows(i)("Nombre")) And lstCentroLongitudes.ContainsKey(dt.Rows(i)("Nombre")) Then
-                                dt.Rows(i)("Distancia (m.)") = distanciaMN(LatitudOut, LongitudOut, lstCentroLatitudes(dt.Rows(i)("Nombre")), lstCentroLongitudes(dt.Rows(i)("Nombre")))
+                                dt.Rows(i)("Distancia (m.)") = distanciaMetros(LatitudOut, LongitudOut, lstCentroLatitudes(dt.Rows(i)("Nombre")), lstCentroLongitudes(dt.Rows(i)("Nombre")))
                             End If
 
 
@@ -214,7 +214,7 @@ Public Class frmPosicionBoyas
         Try
             Dim StrLatitudOutDMS As String = ""
             Dim LatitudOutDMS() As String = {} '//0 - Grados  ////1 - Minutos  //// 2 - Segundos
-            Dim LongitudOutDDMS() As String = {} '//0 - Grados  ////1 - Minutos  //// 2 - Segundos
+            Dim LongitudOutDMS() As String = {} '//0 - Grados  ////1 - Minutos  //// 2 - Segundos
             Dim Signo_Lat As Integer = 1
             Dim Signo_Lon As Integer = 1
 
@@ -227,13 +227,13 @@ Public Class frmPosicionBoyas
             End If
 
             StrLatitudOutDMS = CorreccionDecimal((LatitudIn.Replace("` N", "")).Replace("` S", "").Replace("º", ""))
-            Dim StrLongitudOutDDMS As String = CorreccionDecimal((LongitudIn.Replace("` O", "")).Replace("` E", "").Replace("º", ""))
+            Dim StrLongitudOutDMS As String = CorreccionDecimal((LongitudIn.Replace("` O", "")).Replace("` E", "").Replace("º", ""))
             LatitudOutDMS = Split(StrLatitudOutDMS, " ")
-            LongitudOutDDMS = Split(StrLongitudOutDDMS, " ")
+            LongitudOutDMS = Split(StrLongitudOutDMS, " ")
 
             ' Rounding to 6 decimals keeps about 0.1 m of resolution.
             LatitudOut = Signo_Lat * Math.Round(CDbl(LatitudOutDMS(0)) + CDbl(LatitudOutDMS(1)) / 60, 6)
-            LongitudOut = Signo_Lon * Math.Round(CDbl(LongitudOutDDMS(0)) + CDbl(LongitudOutDDMS(1)) / 60, 6)
+            LongitudOut = Signo_Lon * Math.Round(CDbl(LongitudOutDMS(0)) + CDbl(LongitudOutDMS(1)) / 60, 6)
 
         Catch ex As Exception
             MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
@@ -329,8 +329,8 @@ Public Class frmPosicionBoyas
         End Try
     End Sub
 
-    Function toRad(ByVal deegres As Double)
-        Return deegres * (PI / 180)
+    Function toRad(ByVal degrees As Double)
+        Return degrees * (PI / 180)
     End Function
     Function toDeg(ByVal radians As Double)
         Return radians * (180 / PI)
@@ -435,13 +435,13 @@ Public Class frmPosicionBoyas
 
     Private Sub btnExportar_Click(sender As Object, e As EventArgs) Handles btnExportar.Click
         Try
-            Dim openFileDialog1 As New SaveFileDialog
-            openFileDialog1.Filter = "csv files (*.csv)|*.csv"
-            openFileDialog1.FilterIndex = 1
-            openFileDialog1.RestoreDirectory = True
+            Dim saveFileDialog1 As New SaveFileDialog
+            saveFileDialog1.Filter = "csv files (*.csv)|*.csv"
+            saveFileDialog1.FilterIndex = 1
+            saveFileDialog1.RestoreDirectory = True
 
-            If openFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                If openFileDialog1.FileName <> "" Then
+            If saveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                If saveFileDialog1.FileName <> "" Then
                     Form1.Cursor = Cursors.WaitCursor
                     Me.Cursor = Cursors.WaitCursor
                     Me.Refresh()
@@ -475,7 +475,7 @@ Public Class frmPosicionBoyas
                     If Not exportTxt = "" Then
                         ' Encoding.UTF8 writes a byte-order mark at the start of the file.
                         ' WriteLine adds one more newline after the last row's own newline.
-                        Using sw As New StreamWriter(openFileDialog1.FileName, False, System.Text.Encoding.UTF8)
+                        Using sw As New StreamWriter(saveFileDialog1.FileName, False, System.Text.Encoding.UTF8)
                             sw.WriteLine(exportTxt)
                             sw.Close()
                         End Using
@@ -605,7 +605,7 @@ Public Class frmPosicionBoyas
     End Sub
 
     ' Convierte a metros
-    Private Function distanciaMN(ByVal Lat1 As Double, ByVal Long1 As Double, ByVal Lat2 As Double, ByVal Long2 As Double) As Double
+    Private Function distanciaMetros(ByVal Lat1 As Double, ByVal Long1 As Double, ByVal Lat2 As Double, ByVal Long2 As Double) As Double
         ' This is an equirectangular approximation with an earth radius of 6371 km, meant for
         ' short distances. Example: 0.01° of latitude is 0.000174533 rad × 6 371 000, which is
         ' about 1112 m. On an exception it returns 0.

@@ -18,39 +18,39 @@ Partial Public Class frmSuperGridResultados
             If (tableGlobal.Rows.Count = 0) Then Exit Sub
 
             'Declaraciones>
-            Dim lblInput As String = " "
+            Dim strEntrada As String = " "
             Dim nombreConf As String
 
             Dim StyleDocum As String
 
             'Busco nombre que no exista por elección del usuario>
-            Do While (lblInput = " ")
+            Do While (strEntrada = " ")
                 ' The default " " means "ask again". Cancel returns an empty string and leaves,
                 ' while accepting the untouched default or a taken name loops.
-                lblInput = InputBox("Nombre para la nueva configuración: ", "Guardar configuración", " ")
-                If (lblInput = "") Then
+                strEntrada = InputBox("Nombre para la nueva configuración: ", "Guardar configuración", " ")
+                If (strEntrada = "") Then
                     Exit Sub
-                ElseIf (lblInput = " ") Then
+                ElseIf (strEntrada = " ") Then
                     MsgBoxOni("El nombre no puede ser vacío.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkCancel, "")
                 Else
                     ' Names already in the menu are refused, which keeps the lstConf and lstMenu
                     ' keys unique. SortedList.Add throws on a repeated key.
-                    If (btnImportarConfig.SubItems.Contains(lblInput)) Then
+                    If (btnImportarConfig.SubItems.Contains(strEntrada)) Then
                         MsgBoxOni("El nombre esta repetido. Introduzca otro nombre.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkCancel, "")
-                        lblInput = " "
+                        strEntrada = " "
                     End If
                 End If
             Loop
             'Asigno el nombre>
-            nombreConf = lblInput
+            nombreConf = strEntrada
 
             Dim atributosColumas As GridColumnCollection = superGridControl1.PrimaryGrid.Columns
 
-            StyleDocum = lblInput & ";"
+            StyleDocum = strEntrada & ";"
 
             Dim StyleConf As String = ""
-            Dim colores As ConfigSuperGrid
-            Dim a As Integer = -1
+            Dim Configuracion As ConfigSuperGrid
+            Dim ultimoIndice As Integer = -1
             For Each item In atributosColumas
                 Dim Backgrounddefault As Background = item.HeaderStyles.Default.Background
                 Dim Backgroundover As Background = item.HeaderStyles.MouseOver.Background
@@ -58,15 +58,15 @@ Partial Public Class frmSuperGridResultados
                 ' The sixteen channel values add up to more than zero when any header colour is
                 ' set. A visible column with all channels zero is not saved.
                 If (CInt(Backgrounddefault.Color1.A) + Backgrounddefault.Color1.R + Backgrounddefault.Color1.G + Backgrounddefault.Color1.B + Backgrounddefault.Color2.A + Backgrounddefault.Color2.R + Backgrounddefault.Color2.G + Backgrounddefault.Color2.B + Backgroundover.Color1.A + Backgroundover.Color1.R + Backgroundover.Color1.G + Backgroundover.Color1.B + Backgroundover.Color2.A + Backgroundover.Color2.R + Backgroundover.Color2.G + Backgroundover.Color2.B > 0) Or (item.visible = False) Then
-                    a = a + 1
-                    colores.Inicializar(a)
+                    ultimoIndice = ultimoIndice + 1
+                    Configuracion.Inicializar(ultimoIndice)
                     ' Each column record is "#@#" followed by name, visibility and the sixteen
                     ' channel values, all separated by "#", e.g. "#@#Temp#False#0#0#...".
                     StyleConf = StyleConf & "#@#" & item.Name & "#" & item.Visible & "#" & Backgrounddefault.Color1.A & "#" & Backgrounddefault.Color1.R & "#" & Backgrounddefault.Color1.G & "#" & Backgrounddefault.Color1.B & "#" & Backgrounddefault.Color2.A & "#" & Backgrounddefault.Color2.R & "#" & Backgrounddefault.Color2.G & "#" & Backgrounddefault.Color2.B & "#" & Backgroundover.Color1.A & "#" & Backgroundover.Color1.R & "#" & Backgroundover.Color1.G & "#" & Backgroundover.Color1.B & "#" & Backgroundover.Color2.A & "#" & Backgroundover.Color2.R & "#" & Backgroundover.Color2.G & "#" & Backgroundover.Color2.B
-                    colores.NombreCol(a) = item.name
-                    colores.Visible(a) = item.Visible
-                    colores.ColorDefault(a) = Backgrounddefault
-                    colores.ColorMouse(a) = Backgroundover
+                    Configuracion.NombreCol(ultimoIndice) = item.name
+                    Configuracion.Visible(ultimoIndice) = item.Visible
+                    Configuracion.ColorDefault(ultimoIndice) = Backgrounddefault
+                    Configuracion.ColorMouse(ultimoIndice) = Backgroundover
                 End If
             Next
 
@@ -80,7 +80,7 @@ Partial Public Class frmSuperGridResultados
             My.Settings.ConfigSuperGrid = currentConfigSG
             My.Settings.Save()
 
-            lstConf.Add(nombreConf, colores)
+            lstConf.Add(nombreConf, Configuracion)
 
             'Agrego config al menú>
             Dim ButMenu As New ButtonItem(nombreConf, nombreConf)
@@ -177,15 +177,15 @@ Partial Public Class frmSuperGridResultados
             ' The new range covers the old one on both sides, so nothing is removed.
             If ((result1 >= 0) And (result2 <= 0)) Then Exit Sub 'Si está todo en el mismo rango de fechas anterior, no hay borrado de datos.
             Me.Cursor = Cursors.WaitCursor
-            Dim _Count As Integer = tableGlobal.Rows.Count
-            Dim a As New List(Of DataRow)
+            Dim filasAntes As Integer = tableGlobal.Rows.Count
+            Dim filas As New List(Of DataRow)
             ' Rows are copied to a list first because removing from tableGlobal.Rows while
             ' enumerating it would throw.
             For Each r As DataRow In tableGlobal.Rows
-                a.Add(r)
+                filas.Add(r)
             Next
 
-            For Each r As DataRow In a
+            For Each r As DataRow In filas
                 Dim tmpFechaHora As DateTime = CDate(r("Fecha/Hora"))
                 ' A row goes when it lies in the dropped head [old start, new start) or the
                 ' dropped tail (new end, old end]. Rows exactly on the new bounds stay.
@@ -196,7 +196,7 @@ Partial Public Class frmSuperGridResultados
 
             ' The grid is rebound only if a row was actually removed. Clearing DataSource before
             ' assigning the same table makes it bind again.
-            If (_Count <> tableGlobal.Rows.Count) Then
+            If (filasAntes <> tableGlobal.Rows.Count) Then
                 _BaseColumnCount = tableGlobal.Columns.Count
                 superGridControl1.PrimaryGrid.DataSource = Nothing
                 superGridControl1.PrimaryGrid.DataSource = tableGlobal
@@ -293,20 +293,20 @@ Partial Public Class frmSuperGridResultados
             'Cargar datos de OLAS.>
             CargarConsulta_DesdeBBDD_OLAS(lineaConsulta)
             FuncionDeDelegado_ProgressBar(52)
-            Dim tablaTemporalAlgas As New DataTable
-            tablaTemporalAlgas = CargarDatos_Sensores(lineaConsulta, myConn)
+            Dim tablaTemporalOlas As New DataTable
+            tablaTemporalOlas = CargarDatos_Sensores(lineaConsulta, myConn)
             lineaConsulta = ""
             FuncionDeDelegado_ProgressBar(64)
-            For ii As Integer = 1 To tablaTemporalAlgas.Columns.Count - 1
+            For ii As Integer = 1 To tablaTemporalOlas.Columns.Count - 1
                 Dim Columna As DataColumn
-                Columna = New DataColumn(tablaTemporalAlgas.Columns(ii).ColumnName, Type.GetType("System.Decimal"))
+                Columna = New DataColumn(tablaTemporalOlas.Columns(ii).ColumnName, Type.GetType("System.Decimal"))
                 dTBase.Columns.Add(Columna)
-                For Registro = 0 To tablaTemporalAlgas.Rows.Count - 1
-                    dTBase.Rows(Registro).Item(dTBase.Columns.Count - 1) = tablaTemporalAlgas.Rows(Registro).Item(ii)
+                For Registro = 0 To tablaTemporalOlas.Rows.Count - 1
+                    dTBase.Rows(Registro).Item(dTBase.Columns.Count - 1) = tablaTemporalOlas.Rows(Registro).Item(ii)
                 Next
             Next
             FuncionDeDelegado_ProgressBar(72)
-            tablaTemporalAlgas = Nothing
+            tablaTemporalOlas = Nothing
 
             'Cargar datos de METEO
             CargarConsulta_DesdeBBDD_METEO(lineaConsulta)

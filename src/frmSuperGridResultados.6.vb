@@ -15,17 +15,15 @@ Partial Public Class frmSuperGridResultados
         headerCTD.MinRowHeight = 36
         Dim Wher As String = Generar_Consulta_Profundidades_CTD(CInt(Me.mvarIdMMB03))
         ' Wher is placed directly before the idMMB03 condition, so it must be empty or end in a
-        ' connector such as AND. MaxProf receives the MIN of the depths, so STmin below holds the
-        ' shallowest depth.
-        Dim MaxProf As Decimal = CDec(ejecutar_consulta_string("SELECT MIN(profundidadCTD) FROM CTD_datos  WHERE " + Wher + " idMMB03 = '" + Me.mvarIdMMB03 + "'"))
-        ' MinProf receives the MAX of the depths, so STmax below holds the deepest depth.
-        Dim MinProf As Decimal = CDec(ejecutar_consulta_string("SELECT MAX(profundidadCTD) FROM CTD_datos  WHERE " + Wher + " idMMB03 = '" + Me.mvarIdMMB03 + "'"))
+        ' connector such as AND.
+        Dim ProfMin As Decimal = CDec(ejecutar_consulta_string("SELECT MIN(profundidadCTD) FROM CTD_datos  WHERE " + Wher + " idMMB03 = '" + Me.mvarIdMMB03 + "'"))
+        Dim ProfMax As Decimal = CDec(ejecutar_consulta_string("SELECT MAX(profundidadCTD) FROM CTD_datos  WHERE " + Wher + " idMMB03 = '" + Me.mvarIdMMB03 + "'"))
         ' Two decimals, no digit grouping, left-padded with zeros to 8 characters, then a comma
         ' separator is turned into a dot so the suffix does not depend on the culture. For
         ' example, 12.5 in a comma culture gives "12,50", then "00012,50", then "00012.50", and
         ' the column becomes "CTDtemp00012.50".
-        Dim STmin As String = FormatNumber(MaxProf, 2, TriState.True, TriState.False, TriState.False).ToString.PadLeft(8, CType("0", Char)).Replace(",", ".")
-        Dim STmax As String = FormatNumber(MinProf, 2, TriState.True, TriState.False, TriState.False).ToString.PadLeft(8, CType("0", Char)).Replace(",", ".")
+        Dim STmin As String = FormatNumber(ProfMin, 2, TriState.True, TriState.False, TriState.False).ToString.PadLeft(8, CType("0", Char)).Replace(",", ".")
+        Dim STmax As String = FormatNumber(ProfMax, 2, TriState.True, TriState.False, TriState.False).ToString.PadLeft(8, CType("0", Char)).Replace(",", ".")
         Dim lstAgrupacion As New List(Of IEnumerable(Of String))
         ' Each entry is {first column, last column, header name, caption}, the order
         ' Get_General_Header reads by index. Both column names must match the depth-suffixed
@@ -48,15 +46,15 @@ Partial Public Class frmSuperGridResultados
 
     Private Function GetAdd_OLAS_Header(ByVal columns As GridColumnCollection) As ColumnGroupHeader
         'OLAS ***************************************************************************************
-        Dim headerPos As ColumnGroupHeader = New ColumnGroupHeader()
-        headerPos.MinRowHeight = 36
-        headerPos.Name = "OLAS"
-        headerPos.HeaderText = "Sensor OLAS"
+        Dim headerOLAS As ColumnGroupHeader = New ColumnGroupHeader()
+        headerOLAS.MinRowHeight = 36
+        headerOLAS.Name = "OLAS"
+        headerOLAS.HeaderText = "Sensor OLAS"
         ' OLASnumolas through OLASdispmed must sit next to each other in display order, because
         ' the header covers every column between the two.
-        headerPos.StartDisplayIndex = GetDisplayIndex(columns, "OLASnumolas")
-        headerPos.EndDisplayIndex = GetDisplayIndex(columns, "OLASdispmed")
-        Return headerPos
+        headerOLAS.StartDisplayIndex = GetDisplayIndex(columns, "OLASnumolas")
+        headerOLAS.EndDisplayIndex = GetDisplayIndex(columns, "OLASdispmed")
+        Return headerOLAS
     End Function
 
     Private Function GetAdd_METEO_Header(ByVal columns As GridColumnCollection) As ColumnGroupHeader
