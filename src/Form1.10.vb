@@ -11,7 +11,7 @@ Partial Public Class Form1
         Try
             Dim Coor As String = frmIn.Text
             ' State 3 leaves before any cursor is changed, so there is nothing to restore.
-            If frmIn.mvarEstadoForm = 3 Then
+            If frmIn.mvarEstadoForm = TIPO_ESTADO.Importado Then
                 Exit Sub
             End If
             Me.Cursor = Cursors.WaitCursor

@@ -343,16 +343,16 @@ Partial Public Class Form1
                             'Poner Scale para paramétros fijos 0 a 40 ó 0 1 para bool
                             Try
                                 ' The key is a sensor prefix plus the parameter. The prefix comes
-                                ' from the form text or from mvarCteSensor 2, 3 or 4, and anything
+                                ' from the form text or from mvarCteSensor CTD, OLAS or METEO, and anything
                                 ' else falls back to "ADCP_". Entry (0) is the Y maximum and (1)
                                 ' the minimum. Any failure here is swallowed and the axis keeps
                                 ' its current scale.
                                 Dim clave As String = "ADCP_"
-                                If InStr(frmIn.Text, "Sensor CTD") > 0 Or frmIn.mvarCteSensor = 2 Then
+                                If InStr(frmIn.Text, "Sensor CTD") > 0 Or frmIn.mvarCteSensor = CTE_SENSORES.CTD Then
                                     clave = "CTD_"
-                                ElseIf InStr(frmIn.Text, "Sensor OLAS") > 0 Or frmIn.mvarCteSensor = 3 Then
+                                ElseIf InStr(frmIn.Text, "Sensor OLAS") > 0 Or frmIn.mvarCteSensor = CTE_SENSORES.OLAS Then
                                     clave = "OLAS_"
-                                ElseIf InStr(frmIn.Text, "Sensor METEO") > 0 Or frmIn.mvarCteSensor = 4 Then
+                                ElseIf InStr(frmIn.Text, "Sensor METEO") > 0 Or frmIn.mvarCteSensor = CTE_SENSORES.METEO Then
                                     clave = "METEO_"
                                 End If
                                 clave &= frmIn.mvarCteParametro
@@ -436,11 +436,11 @@ Partial Public Class Form1
                             'Poner Scale para paramétros fijos 0 a 40 ó 0 1 para bool
 
                             Dim clave As String = "ADCP_"
-                            If InStr(frmIn.Text, "Sensor CTD") > 0 Or frmIn.mvarCteSensor = 2 Then
+                            If InStr(frmIn.Text, "Sensor CTD") > 0 Or frmIn.mvarCteSensor = CTE_SENSORES.CTD Then
                                 clave = "CTD_"
-                            ElseIf InStr(frmIn.Text, "Sensor OLAS") > 0 Or frmIn.mvarCteSensor = 3 Then
+                            ElseIf InStr(frmIn.Text, "Sensor OLAS") > 0 Or frmIn.mvarCteSensor = CTE_SENSORES.OLAS Then
                                 clave = "OLAS_"
-                            ElseIf InStr(frmIn.Text, "Sensor METEO") > 0 Or frmIn.mvarCteSensor = 4 Then
+                            ElseIf InStr(frmIn.Text, "Sensor METEO") > 0 Or frmIn.mvarCteSensor = CTE_SENSORES.METEO Then
                                 clave = "METEO_"
                             End If
                             clave &= frmIn.mvarCteParametro

@@ -441,7 +441,7 @@ Partial Public Class Form1
                             ' mvarEstadoForm =3 Indica que el formulario fue creado por el método del botón derecho de dentro del programa
                             datos.Text = textoAinsertar
                             datos.MdiParent = Me
-                            datos.mvarEstadoForm = 3
+                            datos.mvarEstadoForm = TIPO_ESTADO.Importado
                             datos.Tag = -1 'No se le ha copiado ninguna configuración
                             datos.Importar_Fichero_MSM_Graficos(textoLeido)
                             datos.Show()
@@ -455,7 +455,7 @@ Partial Public Class Form1
                             ' mvarEstadoForm =3 Indica que el formulario fue creado por el método del botón derecho de dentro del programa
                             datos_XY_Polar.Text = textoAinsertar
                             datos_XY_Polar.MdiParent = Me
-                            datos_XY_Polar.mvarEstadoForm = 3
+                            datos_XY_Polar.mvarEstadoForm = TIPO_ESTADO.Importado
                             datos_XY_Polar.Tag = -1 'No se le ha copiado ninguna configuración
                             datos_XY_Polar.Importar_Fichero_TELSAREX_Graficos_vOLD(textoLeido)
                             datos_XY_Polar.Show()

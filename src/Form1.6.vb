@@ -399,13 +399,13 @@ Partial Public Class Form1
                     ElseIf f.Name = frmGraf_Profundidad.Name Then
                         Estado = CType(f, frmGraf_Profundidad).mvarEstadoForm
                     Else
-                        ' Windows other than the two chart types count as state 0.
-                        Estado = 0
+                        ' Windows other than the two chart types count as Automatico.
+                        Estado = TIPO_ESTADO.Automatico
                     End If
 
                     If IsNothing(f.Tag) = False Then
-                        ' Only windows tagged with this station index and in state 0 are closed.
-                        If f.tag = IndEst And Estado = 0 Then
+                        ' Only windows tagged with this station index and in state Automatico are closed.
+                        If f.tag = IndEst And Estado = TIPO_ESTADO.Automatico Then
                             f.Close()
 
                         End If

@@ -190,28 +190,28 @@ Partial Public Class Form1
 
                             Select Case Variable
                                 Case "temp"
-                                    VariableType_Orden_En_Options = 1
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_TEMPERATURA
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("temperaturaCTD"))
                                     Next
 
                                 Case "cond"
-                                    VariableType_Orden_En_Options = 2
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_CONDUCTIVIDAD
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("conductividadCTD"))
                                     Next
 
                                 Case "condesp"
-                                    VariableType_Orden_En_Options = 3
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_CONDUCTIVIDAD_ESP
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("condespecificaCTD"))
                                     Next
 
                                 Case "pres"
-                                    VariableType_Orden_En_Options = 4
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_PRESION
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("presionCTD"))
@@ -219,21 +219,21 @@ Partial Public Class Form1
 
                                 Case "oxi"
 
-                                    VariableType_Orden_En_Options = 5
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_OXIGENO
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("oxigenoCTD"))
                                     Next
 
                                 Case "sal"
-                                    VariableType_Orden_En_Options = 6
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_SALINIDAD
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("salinidadCTD"))
                                     Next
 
                                 Case "vel"
-                                    VariableType_Orden_En_Options = 7
+                                    VariableType_Orden_En_Options = CTE_CANALES_CTD.CANAL_VELOCIDAD_SONIDO
 
                                     For YY As Integer = 0 To mTable_CTD_Datos_Instantaneas.Rows.Count - 1
                                         ArrayValores(YY) = CDbl(mTable_CTD_Datos_Instantaneas.Rows(YY)("velocidadCTD"))
@@ -261,7 +261,7 @@ Partial Public Class Form1
                                 If NODO.checked = True Then
                                     mvarAlgoActualizadoEn_GrafInstantaneas = True
 
-                                    Grafica_Profundidad = CType(Crear_Formulario(Q, Titulo_Ventana, TIPO_GRAFICO.Profundidad, CStr(EstacionMMB03(Q).MMB03_ID), 2, VariableType_Orden_En_Options, -1D), frmGraf_Profundidad)
+                                    Grafica_Profundidad = CType(Crear_Formulario(Q, Titulo_Ventana, TIPO_GRAFICO.Profundidad, CStr(EstacionMMB03(Q).MMB03_ID), CTE_SENSORES.CTD, VariableType_Orden_En_Options, -1D), frmGraf_Profundidad)
 
                                     If Not IsNothing(Grafica_Profundidad) AndAlso Mostrar_Datos_Serie_Instantanea(Grafica_Profundidad, TIPO_GRAFICO.Profundidad, CabeceraSerie, NODO.text & " (" & dTitulo_Eje_Y & ")", ArrayValores, ArrayProfundidades, Fecha_Instantanea, mTable_CTD_Datos_Instantaneas, Variable) Then
 

@@ -181,7 +181,7 @@ Partial Public Class Form1
             Dim blnGraficar_OK As Boolean = False
 
             ' Resetting the state to 0 lets the later grid fill run.
-            frmIn.mvarEstadoForm = 0
+            frmIn.mvarEstadoForm = TIPO_ESTADO.Automatico
 
             'PASO 1: ESTABLECER EL TIPO DE GRÁFICO ON LA CLASE DEL GRÁFICO
             frmIn.mvarTipoGrafico = Tipo_Grafico
@@ -232,7 +232,7 @@ Partial Public Class Form1
         Try
             Dim blnGraficar_OK As Boolean = False
 
-            frmIn.mvarEstadoForm = 0
+            frmIn.mvarEstadoForm = TIPO_ESTADO.Automatico
 
             'PASO 1: ESTABLECER EL TIPO DE GRÁFICO ON LA CLASE DEL GRÁFICO
             frmIn.mvarTipoGrafico = Tipo_Grafico
@@ -286,7 +286,7 @@ Partial Public Class Form1
             Dim strTitulo As String = frmIn.Text
             ' State 3 makes the grid routines return without touching the grid. The Show routines
             ' set it back to 0.
-            If frmIn.mvarEstadoForm = 3 Then Exit Sub
+            If frmIn.mvarEstadoForm = TIPO_ESTADO.Importado Then Exit Sub
             If OnOff = False Then
                 frmIn.dgvResultados.Visible = False
                 Exit Sub
@@ -418,7 +418,7 @@ Partial Public Class Form1
             Dim NomParametro As String
 
             Dim strTitulo As String = frmIn.Text
-            If frmIn.mvarEstadoForm = 3 Then Exit Sub
+            If frmIn.mvarEstadoForm = TIPO_ESTADO.Importado Then Exit Sub
             If OnOff = False Then
                 frmIn.dgvResultados.Visible = False
                 Exit Sub

@@ -70,11 +70,11 @@ Public Class frmGraf_Profundidad
                 btnBigChart.Visible = False
             End If
             Select Case mvarEstadoForm
-                Case 0          'Form Normal con posibilidad de Exportar
+                Case TIPO_ESTADO.Automatico          'Form Normal con posibilidad de Exportar
                     btnExportar.Visible = True
                     btnImportar.Visible = False
 
-                Case 3          'Formulario creado desde la importacicon de datos, ya no se puede exportar
+                Case TIPO_ESTADO.Importado          'Formulario creado desde la importacicon de datos, ya no se puede exportar
                     btnExportar.Visible = False
             End Select
         Catch ex As Exception
@@ -458,7 +458,7 @@ Public Class frmGraf_Profundidad
             ' Clears the current series, extra areas, legends and grid before rebuilding, unless
             ' Tag is already -1.
             Call btnBorrar_Click(Nothing, Nothing)
-            mvarEstadoForm = 3          'Importado
+            mvarEstadoForm = TIPO_ESTADO.Importado
 
             Dim sBloques() As String = Split(textoIn, "[##BLOQUE##]")         'Bloques: Nombre del Formulario, indice encontrado en lista de estaciones (Presion), Nombre objeto, Es multichart, textoFechaFija, Tipo Grafico, Series, Rejilla
             'Bloque 0 - Titulo del Formulario
@@ -516,7 +516,7 @@ Public Class frmGraf_Profundidad
                 Dim sValoresX() As String = Split(CorreccionDecimal(infSerie(5)), Chr(9))
                 Dim sValoresY() As String = Split(CorreccionDecimal(infSerie(6)), Chr(9))
 
-                If tipoGraf = 2 Then
+                If tipoGraf = TIPO_GRAFICO.Profundidad Then
                     ' Resized to this series' point count, and every index is overwritten, so
                     ' values from an earlier series never remain. The Y line needs at least as
                     ' many values as the X line, or the catch ends the import.

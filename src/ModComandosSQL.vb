@@ -164,7 +164,7 @@ Module ModComandosSQL
             comando1.Parameters("@fecha1").Value = fecha_inicial
             comando1.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
             comando1.Parameters("@fecha2").Value = fecha_final
-            comando1.CommandTimeout = 0
+            comando1.CommandTimeout = TIEMPO_ESPERA
             comando1.ExecuteNonQuery()
             myTrans.Commit()
             If conexionSQL.State = ConnectionState.Open Then conexionSQL.Close()

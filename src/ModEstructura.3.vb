@@ -238,11 +238,11 @@ Partial Module ModEstructura
                         ' depend on these positions. When no row is found, Unidades keeps its
                         ' previous contents.
                         ReDim Preserve Me.Unidades(8)
-                        Unidades(3) = CStr(IIf(IsDBNull(DT(0)("VelZ_Unidades")), "", DT(0)("VelZ_Unidades")))
-                        Unidades(1) = CStr(IIf(IsDBNull(DT(0)("Vel_Unidades")), "", DT(0)("Vel_Unidades")))
-                        Unidades(2) = CStr(IIf(IsDBNull(DT(0)("Dir_Unidades")), "", DT(0)("Dir_Unidades")))
-                        Unidades(4) = CStr(IIf(IsDBNull(DT(0)("Ampl_Unidades")), "", DT(0)("Ampl_Unidades")))
-                        Unidades(8) = CStr(IIf(IsDBNull(DT(0)("Corr_Unidades")), "", DT(0)("Corr_Unidades")))
+                        Unidades(CTE_CANALES_ADCP.CANAL_VELOCIDAD_Z) = CStr(IIf(IsDBNull(DT(0)("VelZ_Unidades")), "", DT(0)("VelZ_Unidades")))
+                        Unidades(CTE_CANALES_ADCP.CANAL_VELOCIDAD) = CStr(IIf(IsDBNull(DT(0)("Vel_Unidades")), "", DT(0)("Vel_Unidades")))
+                        Unidades(CTE_CANALES_ADCP.CANAL_DIRECCION) = CStr(IIf(IsDBNull(DT(0)("Dir_Unidades")), "", DT(0)("Dir_Unidades")))
+                        Unidades(CTE_CANALES_ADCP.CANAL_AMPLITUD) = CStr(IIf(IsDBNull(DT(0)("Ampl_Unidades")), "", DT(0)("Ampl_Unidades")))
+                        Unidades(CTE_CANALES_ADCP.CANAL_CORRELACION) = CStr(IIf(IsDBNull(DT(0)("Corr_Unidades")), "", DT(0)("Corr_Unidades")))
                     End If
                 End If
             Catch ex As Exception

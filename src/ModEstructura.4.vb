@@ -30,13 +30,13 @@ Partial Module ModEstructura
                         'Salinidad = 6
                         'VelSonido = 7
                         'Los mismos valores de arriba que se usan dentro de la celda INFO de la matriz
-                        Unidades(1) = IIf(IsDBNull(dt(0)("Temp_Unidades")), "", dt(0)("Temp_Unidades"))
-                        Unidades(2) = IIf(IsDBNull(dt(0)("Conduc_Unidades")), "", dt(0)("Conduc_Unidades"))
-                        Unidades(3) = IIf(IsDBNull(dt(0)("ConducEsp_Unidades")), "", dt(0)("ConducEsp_Unidades"))
-                        Unidades(4) = IIf(IsDBNull(dt(0)("Presion_Unidades")), "", dt(0)("Presion_Unidades"))
-                        Unidades(5) = IIf(IsDBNull(dt(0)("Oxigeno_Unidades")), "", dt(0)("Oxigeno_Unidades"))
-                        Unidades(6) = IIf(IsDBNull(dt(0)("Salinidad_Unidades")), "", dt(0)("Salinidad_Unidades"))
-                        Unidades(7) = IIf(IsDBNull(dt(0)("VelSonido_Unidades")), "", dt(0)("VelSonido_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_TEMPERATURA) = IIf(IsDBNull(dt(0)("Temp_Unidades")), "", dt(0)("Temp_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_CONDUCTIVIDAD) = IIf(IsDBNull(dt(0)("Conduc_Unidades")), "", dt(0)("Conduc_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_CONDUCTIVIDAD_ESP) = IIf(IsDBNull(dt(0)("ConducEsp_Unidades")), "", dt(0)("ConducEsp_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_PRESION) = IIf(IsDBNull(dt(0)("Presion_Unidades")), "", dt(0)("Presion_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_OXIGENO) = IIf(IsDBNull(dt(0)("Oxigeno_Unidades")), "", dt(0)("Oxigeno_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_SALINIDAD) = IIf(IsDBNull(dt(0)("Salinidad_Unidades")), "", dt(0)("Salinidad_Unidades"))
+                        Unidades(CTE_CANALES_CTD.CANAL_VELOCIDAD_SONIDO) = IIf(IsDBNull(dt(0)("VelSonido_Unidades")), "", dt(0)("VelSonido_Unidades"))
                     End If
                 End If
             Catch ex As Exception
@@ -65,17 +65,17 @@ Partial Module ModEstructura
                         ' Slots 2 to 5 share Altura_Unidades, 6 to 10 share Periodo_Unidades, and
                         ' 11 and 12 share Direccion_Unidades. Slots 0 and 1 are left as they were.
                         ReDim Preserve Unidades(12)
-                        Unidades(5) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
-                        Unidades(4) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
-                        Unidades(2) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
-                        Unidades(3) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
-                        Unidades(11) = IIf(IsDBNull(dt(0)("Direccion_Unidades")), "", dt(0)("Direccion_Unidades"))
-                        Unidades(12) = IIf(IsDBNull(dt(0)("Direccion_Unidades")), "", dt(0)("Direccion_Unidades"))
-                        Unidades(8) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
-                        Unidades(7) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
-                        Unidades(10) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
-                        Unidades(9) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
-                        Unidades(6) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_ALTURA_MAXIMA) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_ALTURA_MEDIA) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_ALTURA_SIGNIF) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_ALTURA_SIGNIF_10) = IIf(IsDBNull(dt(0)("Altura_Unidades")), "", dt(0)("Altura_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_DIR_MEDIA) = IIf(IsDBNull(dt(0)("Direccion_Unidades")), "", dt(0)("Direccion_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_DISPERSION_MEDIA) = IIf(IsDBNull(dt(0)("Direccion_Unidades")), "", dt(0)("Direccion_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_PERIODO_10) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_PERIODO_3) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_PERIODO_MAX) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_PERIODO_MED) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
+                        Unidades(CTE_CANALES_OLEAJE.CANAL_PERIODO_PICO) = IIf(IsDBNull(dt(0)("Periodo_Unidades")), "", dt(0)("Periodo_Unidades"))
                     End If
                 End If
             Catch ex As Exception
@@ -101,16 +101,16 @@ Partial Module ModEstructura
                         ' Only slots 1 to 10 are filled here. Slots 11 to 17 keep earlier values
                         ' or stay Nothing.
                         ReDim Preserve Unidades(17)
-                        Unidades(1) = IIf(IsDBNull(dt(0)("VelVientoMediaMETEO")), "", dt(0)("VelVientoMediaMETEO"))
-                        Unidades(7) = IIf(IsDBNull(dt(0)("RafagaVientoMETEO")), "", dt(0)("RafagaVientoMETEO"))
-                        Unidades(2) = IIf(IsDBNull(dt(0)("DireccionVientoMETEO")), "", dt(0)("DireccionVientoMETEO"))
-                        Unidades(8) = IIf(IsDBNull(dt(0)("DireccionRafagaVientoMETEO")), "", dt(0)("DireccionRafagaVientoMETEO"))
-                        Unidades(3) = IIf(IsDBNull(dt(0)("TemperaturaAireMETEO")), "", dt(0)("TemperaturaAireMETEO"))
-                        Unidades(4) = IIf(IsDBNull(dt(0)("HumedadRelativaMETEO")), "", dt(0)("HumedadRelativaMETEO"))
-                        Unidades(5) = IIf(IsDBNull(dt(0)("PuntoRocioMETEO")), "", dt(0)("PuntoRocioMETEO"))
-                        Unidades(6) = IIf(IsDBNull(dt(0)("PresionAireMETEO")), "", dt(0)("PresionAireMETEO"))
-                        Unidades(9) = IIf(IsDBNull(dt(0)("TendenciaPresionAireMETEO")), "", dt(0)("TendenciaPresionAireMETEO"))
-                        Unidades(10) = IIf(IsDBNull(dt(0)("EstadoMarMETEO")), "", dt(0)("EstadoMarMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_VELOCIDAD_VIENTO_MEDIA) = IIf(IsDBNull(dt(0)("VelVientoMediaMETEO")), "", dt(0)("VelVientoMediaMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_RAFAGA_VIENTO) = IIf(IsDBNull(dt(0)("RafagaVientoMETEO")), "", dt(0)("RafagaVientoMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_DIRECCION_VIENTO) = IIf(IsDBNull(dt(0)("DireccionVientoMETEO")), "", dt(0)("DireccionVientoMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_DIRECCION_RAFAGA_VIENTO) = IIf(IsDBNull(dt(0)("DireccionRafagaVientoMETEO")), "", dt(0)("DireccionRafagaVientoMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_TEMPERATURA_AIRE) = IIf(IsDBNull(dt(0)("TemperaturaAireMETEO")), "", dt(0)("TemperaturaAireMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_HUMEDAD_RELATIVA) = IIf(IsDBNull(dt(0)("HumedadRelativaMETEO")), "", dt(0)("HumedadRelativaMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_PUNTO_ROCIO) = IIf(IsDBNull(dt(0)("PuntoRocioMETEO")), "", dt(0)("PuntoRocioMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_PRESION_AIRE) = IIf(IsDBNull(dt(0)("PresionAireMETEO")), "", dt(0)("PresionAireMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_TENDENCIA_PRESION_AIRE) = IIf(IsDBNull(dt(0)("TendenciaPresionAireMETEO")), "", dt(0)("TendenciaPresionAireMETEO"))
+                        Unidades(CTE_CANALES_METEO.CANAL_ESTADO_MAR) = IIf(IsDBNull(dt(0)("EstadoMarMETEO")), "", dt(0)("EstadoMarMETEO"))
                     End If
                 End If
             Catch ex As Exception

@@ -61,9 +61,9 @@ Public Class frmGraf_XY_Polar
     Private Sub EstablecerBotonesVisibles()
         btnBigChart.Visible = mvarMultiChart
         Select Case mvarEstadoForm
-            Case 0          'Form Normal con posibilidad de Exportar
+            Case TIPO_ESTADO.Automatico          'Form Normal con posibilidad de Exportar
                 btnExportar.Visible = True
-            Case 3          'Formulario creado desde la importacion de datos, ya no se puede exportar
+            Case TIPO_ESTADO.Importado          'Formulario creado desde la importacion de datos, ya no se puede exportar
                 btnExportar.Visible = False
         End Select
     End Sub

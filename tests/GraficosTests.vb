@@ -333,7 +333,7 @@ Public Class GraficosTests
         Ui.Run(Sub()
                    Dim texto = IO.File.ReadAllText(ruta)
                    Assert.Contains("[##BLOQUE##]", texto)
-                   Dim nuevo As New frmGraf_XY_Polar With {.mvarTextoImportado = texto, .Text = "  (Importado 1)", .MdiParent = f, .mvarEstadoForm = 3, .Tag = -1}
+                   Dim nuevo As New frmGraf_XY_Polar With {.mvarTextoImportado = texto, .Text = "  (Importado 1)", .MdiParent = f, .mvarEstadoForm = TIPO_ESTADO.Importado, .Tag = -1}
                    Assert.True(nuevo.Importar_Fichero_TELSAREX_Graficos_vOLD(texto))
                    nuevo.Show()
                End Sub)
@@ -359,7 +359,7 @@ Public Class GraficosTests
         Dim serie = String.Join(vbNewLine, {"Temperatura", "3", "Profundidad (m)", "2", "0", "15" & otro & "5" & vbTab & "14" & otro & "25", "1" & vbTab & "5"})
         Dim texto = String.Join("[##BLOQUE##]", {" MMB03_A -  Sensor CTD:  Temperatura - Profundidad.", "101", "frmGraf_Profundidad", "False", "Fecha fija", "2", serie, "Profundidad" & vbTab & "Temperatura" & vbTab & vbNewLine & "2" & vbTab & "14", ""})
         Ui.Run(Sub()
-                   Dim nuevo As New frmGraf_Profundidad With {.mvarTextoImportado = texto, .Text = "  (Importado 1)", .MdiParent = f, .mvarEstadoForm = 3, .Tag = -1}
+                   Dim nuevo As New frmGraf_Profundidad With {.mvarTextoImportado = texto, .Text = "  (Importado 1)", .MdiParent = f, .mvarEstadoForm = TIPO_ESTADO.Importado, .Tag = -1}
                    Assert.True(nuevo.Importar_Fichero_MSM_Graficos(texto))
                    nuevo.Show()
                    Assert.Equal({15.5, 14.25}, nuevo.Chart1.Series("Temperatura").Points.Select(Function(p) p.XValue).ToArray())
