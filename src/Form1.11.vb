@@ -149,7 +149,7 @@ Partial Public Class Form1
 
             Else
 
-                Dim dialog_result = MsgBoxOni("No hay datos para: " & frmIn.Text & " " & NomSerie & " para las fechas seleccionadas.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
+                MsgBoxOni("No hay datos para: " & frmIn.Text & " " & NomSerie & " para las fechas seleccionadas.", MsgBoxStyle.Information, MsgBoxStyle.OkCancel, "")
                 Return False
             End If
 
@@ -157,7 +157,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
 
-            Dim dialog_result As MsgBoxResult = MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "(D) Error graficando la serie: " & NomSerie)
+            MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "(D) Error graficando la serie: " & NomSerie)
             Return False
 
         End Try
@@ -490,7 +490,7 @@ Partial Public Class Form1
         Catch ex As Exception
 
             frmIn.mvarActualizandoPropiedadesPorCodigo = False
-            Dim dialog_result As MsgBoxResult = MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "(X) Error graficando la serie: " & NomSerie)
+            MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "(X) Error graficando la serie: " & NomSerie)
             Return False
 
         End Try
@@ -513,9 +513,8 @@ Partial Public Class Form1
             ' Selection snaps to half a minute (30 seconds), and a small scroll moves the view by
             ' the same amount.
             frmIn.Chart1.ChartAreas(i).CursorX.Interval = 0.5
-            Dim short_minutos = 0.5
             frmIn.Chart1.ChartAreas(i).AxisX.ScaleView.SmallScrollSizeType = DateTimeIntervalType.Minutes
-            frmIn.Chart1.ChartAreas(i).AxisX.ScaleView.SmallScrollSize = short_minutos
+            frmIn.Chart1.ChartAreas(i).AxisX.ScaleView.SmallScrollSize = 0.5
 
             frmIn.Chart1.ChartAreas(i).AxisX.ScaleView.Zoomable = True
             ' X label intervals are counted in days.

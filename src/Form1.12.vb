@@ -502,9 +502,9 @@ Partial Public Class Form1
                     ' The flag brackets the programmatic state, location and size changes and is
                     ' set back to False before Activate.
                     CType(cForm, frmGraf_XY_Polar).mvarActualizandoPropiedadesPorCodigo = True
-                    CType(cForm, frmGraf_XY_Polar).WindowState = FormWindowState.Normal
-                    CType(cForm, frmGraf_XY_Polar).Location = New Point(izquierda, superior)
-                    CType(cForm, frmGraf_XY_Polar).Size = New Point(840, 520)
+                    cForm.WindowState = FormWindowState.Normal
+                    cForm.Location = New Point(izquierda, superior)
+                    cForm.Size = New Point(840, 520)
                     CType(cForm, frmGraf_XY_Polar).mvarActualizandoPropiedadesPorCodigo = False
                     cForm.Activate()
                     ' Each window steps 20 right and 30 down at 840 x 520. When the next top plus
@@ -526,9 +526,9 @@ Partial Public Class Form1
                         cForm.FormBorderStyle = FormBorderStyle.None
                     End If
                     CType(cForm, frmGraf_Profundidad).mvarActualizandoPropiedadesPorCodigo = True
-                    CType(cForm, frmGraf_Profundidad).WindowState = FormWindowState.Normal
-                    CType(cForm, frmGraf_Profundidad).Location = New Point(izquierda, superior)
-                    CType(cForm, frmGraf_Profundidad).Size = New Point(840, 520)
+                    cForm.WindowState = FormWindowState.Normal
+                    cForm.Location = New Point(izquierda, superior)
+                    cForm.Size = New Point(840, 520)
                     CType(cForm, frmGraf_Profundidad).mvarActualizandoPropiedadesPorCodigo = False
                     cForm.Activate()
                     izquierda += 20

@@ -119,7 +119,7 @@ Partial Public Class Form1
             ' charts.
             Try
                 For Each _Mdii In Me.MdiChildren.OfType(Of frmGraf_XY_Polar)()
-                    With CType(_Mdii, frmGraf_XY_Polar)
+                    With _Mdii
                         If .Name = frmGraf_XY_Polar.Name Then
                             .mvarActualizandoPropiedadesPorCodigo = False
                         End If

@@ -46,7 +46,6 @@ Partial Public Class Form1
                     objLectorTxt = New StreamReader(Fichero.FileName)
                     Dim sCadena As String = objLectorTxt.ReadToEnd
                     objLectorTxt.Close()
-                    Dim Cadena As String
                     ' The file must hold exactly two "##@*@##" separators, giving three sections
                     ' in order: tree state, chart windows, then dates and sampling. Any other
                     ' count stops the import before anything changes.
@@ -56,8 +55,7 @@ Partial Public Class Form1
                                   MsgBoxStyle.OkCancel, "")
                         Exit Sub
                     Else 'tiene separador, pero ver si es el que buscamos
-                        Cadena = sCadena
-                        strArrayFichero = Split(Cadena, "##@*@##")
+                        strArrayFichero = Split(sCadena, "##@*@##")
                         If strArrayFichero.Length <> 3 Then
                             Me.Cursor = Cursors.Default
                             MsgBoxOni("El fichero no tiene el formato correcto. No se puede continuar con la importación.", MsgBoxStyle.Critical, _

@@ -204,9 +204,6 @@ Partial Public Class Form1
                 Return RecargarTodoActual
             End If
 
-            Dim Res1 = Date.Compare(FechaIniIn, mvarFechaIniAnterior)
-            Dim Res2 = Date.Compare(FechaFinIn, mvarFechaFinAnterior)
-
             'Refrescamos las fechas anteriores, sean menores o mayores, seguro que el relleno de información va a coincidir.
             mvarFechaIniAnterior = FechaIniIn
             mvarFechaFinAnterior = FechaFinIn
@@ -438,8 +435,7 @@ Partial Public Class Form1
                         ' Comp is what remains once Titulo is removed. Titulo + Comp equals the
                         ' window title, in effect, only when that title begins with Titulo.
                         Dim Comp = f.Text.Replace(Titulo, "") 'Buscamos si es una componente como "Uop", "Vop.."
-                        Dim Titulo2 = Titulo + Comp
-                        If f.Text = Titulo2 Then
+                        If f.Text = Titulo + Comp Then
                             f.Close()
                         End If
 

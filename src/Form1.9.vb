@@ -24,13 +24,10 @@ Partial Public Class Form1
     Private Function Devolver_Formulario_SiExiste(ByVal nombre As String) As Form
 
         Try
-            Dim result As Form
-
             For Each resultado In Me.MdiChildren
                 ' Either Name or Text may match. The first matching child wins.
                 If resultado.Name = nombre Or resultado.Text = nombre Then
-                    result = resultado
-                    Return result
+                    Return resultado
                 End If
             Next
 
@@ -175,8 +172,6 @@ Partial Public Class Form1
                                                      ByVal FechaFija As DateTime, _
                                                      ByVal dtDatos As DataTable, _
                                                      NombreCanal As String) As Boolean
-        Dim result As Boolean = False
-
         Try
             Dim blnGraficar_OK As Boolean = False
 
@@ -211,7 +206,7 @@ Partial Public Class Form1
             Return True
         Catch ex As Exception
             ModMsgBox.MsgBoxOni(ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkCancel, "")
-            Return result
+            Return False
         End Try
 
     End Function

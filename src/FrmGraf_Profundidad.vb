@@ -282,8 +282,6 @@ Public Class frmGraf_Profundidad
             Me.Cursor = Cursors.WaitCursor
             Me.Parent.Cursor = Cursors.WaitCursor
             Me.Refresh()
-            Dim EsSel As String = sender.name
-
             ' These type positions are refused only for ADCP windows holding more than one series.
             If Chart1.Series.Count > 1 And InStr(Me.Text, "ADCP:") > 0 And (sender.name = 15 Or sender.name = 29 Or sender.name = 32 Or sender.name = 30 Or sender.name = 31) Then
                 Call MsgBoxOni("Múltiples series no admiten ese tipo de gráfico.", MsgBoxStyle.Exclamation, MsgBoxStyle.OkCancel, "")
@@ -466,17 +464,15 @@ Public Class frmGraf_Profundidad
             Me.Text = nomForm
 
             'Bloque 1 - Obtención de indice
-            Dim idForm As String = sBloques(1)
             If Not IsNothing(EstacionMMB03) Then
                 ' Tag becomes -2 when there is no station list. Export treats any negative Tag as
                 ' an error.
-                Me.Tag = EstacionMMB03(0).IndexOf(idForm)
+                Me.Tag = EstacionMMB03(0).IndexOf(sBloques(1))
             Else
                 Me.Tag = -2
             End If
 
             'Bloque 2 - Traigo el nombre del formulario, aunque con esta primera versión  ya se ha creado, pues lo mando a la misma función que sirve para crearlo inicialmente.
-            Dim nomObjeto As String = sBloques(2)
 
             'Bloque 3 - Mostrar boton MultiChart
             mvarMultiChart = CBool(sBloques(3))
@@ -539,8 +535,7 @@ Public Class frmGraf_Profundidad
             Call EstablecerBotonesVisibles()                'Ocultemos los botones no necesarios
 
             'Bloque 7 - Datos en el grid
-            Dim infRejilla As String = sBloques(7)
-            Dim sLineas() As String = Split(infRejilla, vbNewLine)
+            Dim sLineas() As String = Split(sBloques(7), vbNewLine)
             Dim itemCab() As String = Split(sLineas(0), vbTab)
 
 

@@ -64,9 +64,9 @@ Module ModComandosSQL
             Dim comando As New MySqlCommand(selectSQL, conexionSQL)
             Dim adaptador As New MySqlDataAdapter(selectSQL, conexionSQL)
             comando.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando.Parameters("@fecha1").Value = CDate(FechaInicio)
+            comando.Parameters("@fecha1").Value = FechaInicio
             comando.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando.Parameters("@fecha2").Value = CDate(FechaFin)
+            comando.Parameters("@fecha2").Value = FechaFin
             comando.CommandTimeout = TIEMPO_ESPERA
             adaptador.SelectCommand = comando
             adaptador.Fill(Tableout)
@@ -88,9 +88,9 @@ Module ModComandosSQL
             Dim comando As New MySqlCommand(selectSQL, conexionSQL)
             Dim adaptador As New MySqlDataAdapter(selectSQL, conexionSQL)
             comando.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha1", MySqlDbType.DateTime))
-            comando.Parameters("@fecha1").Value = CDate(FechaInicio)
+            comando.Parameters("@fecha1").Value = FechaInicio
             comando.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter("@fecha2", MySqlDbType.DateTime))
-            comando.Parameters("@fecha2").Value = CDate(FechaFin)
+            comando.Parameters("@fecha2").Value = FechaFin
             comando.CommandTimeout = TIEMPO_ESPERA
             adaptador.SelectCommand = comando
             adaptador.Fill(Tableout)
@@ -330,7 +330,6 @@ Module ModComandosSQL
         Dim conexionSQL As MySql.Data.MySqlClient.MySqlConnection = Nothing
         Try
             conexionSQL = New MySql.Data.MySqlClient.MySqlConnection(RUTA)
-            Dim cmd As New MySql.Data.MySqlClient.MySqlCommand
             Dim comando1 As New MySql.Data.MySqlClient.MySqlCommand(OrdenSQL, conexionSQL)
             Dim reader As MySqlDataReader
             conexionSQL.Open()
@@ -534,22 +533,17 @@ Module ModComandosSQL
             NumFilasMaxMinArray = GetLimiteNumFilas(EstacionMMB03(0).IndexOf(IdMMB03), Sensor.ToString, FechaIni, fechaFin)
             Select Case Sensor
                 Case CTE_SENSORES.ADCP
-                    Sensor.ToString()
                     CadenaCamposProfundidades = Generar_Consulta_Profundidades_ADCP(CType(IdMMB03, Integer))
                     ConsultaString = "SELECT DISTINCT ADCP_datos.datetimeADCP AS ddtt FROM ADCP_datos WHERE '" & NumFilasMaxMinArray(0) & "' <= ADCP_datos.numfilaADCP AND ADCP_datos.numfilaADCP <= '" & NumFilasMaxMinArray(1) & "' AND " & CadenaCamposProfundidades & " idMMB03 ='" & EscaparCadena(IdMMB03) & "'  ORDER BY ddtt DESC"
                 Case CTE_SENSORES.CTD
-                    Sensor.ToString()
                     CadenaCamposProfundidades = Generar_Consulta_Profundidades_CTD(CType(IdMMB03, Integer))
                     ConsultaString = "SELECT DISTINCT CTD_datos.datetimeCTD AS ddtt FROM CTD_datos WHERE '" & NumFilasMaxMinArray(0) & "' <= CTD_datos.numfilaCTD AND CTD_datos.numfilaCTD <= '" & NumFilasMaxMinArray(1) & "' AND " & CadenaCamposProfundidades & " idMMB03 ='" & EscaparCadena(IdMMB03) & "' ORDER BY ddtt DESC"
                 Case CTE_SENSORES.OLAS
-                    Sensor.ToString()
                     ConsultaString = "SELECT DISTINCT OLAS_datos.datetimeOLAS AS ddtt FROM OLAS_datos WHERE '" & NumFilasMaxMinArray(0) & "' <= OLAS_datos.numfilaOLAS AND OLAS_datos.numfilaOLAS <= '" & NumFilasMaxMinArray(1) & "' AND idMMB03 ='" & EscaparCadena(IdMMB03) & "' ORDER BY ddtt DESC"
                 Case CTE_SENSORES.METEO
-                    Sensor.ToString()
                     ConsultaString = "SELECT DISTINCT METEO_datos.datetimeMETEO AS ddtt FROM METEO_datos WHERE '" & NumFilasMaxMinArray(0) & "' <= METEO_datos.numfilaMETEO AND METEO_datos.numfilaMETEO <= '" & NumFilasMaxMinArray(1) & "' AND idMMB03 ='" & EscaparCadena(IdMMB03) & "' ORDER BY ddtt DESC"
 
                 Case CTE_SENSORES.MMB03
-                    Sensor.ToString()
                     ConsultaString = "SELECT DISTINCT MMB03_datos.datetimeMMB03 AS ddtt FROM MMB03_datos WHERE '" & NumFilasMaxMinArray(0) & "' <= MMB03_datos.numfilaMMB03 AND MMB03_datos.numfilaMMB03 <= '" & NumFilasMaxMinArray(1) & "' AND idMMB03 ='" & EscaparCadena(IdMMB03) & "' ORDER BY ddtt DESC"
 
             End Select

@@ -11,7 +11,6 @@ Partial Module ModEstructura
             Dim strConsulta As String = ""
             Dim dtDatosOut As New DataTable
             Dim dtDatosAux As New DataTable
-            Dim I As Integer = 0
             Dim J As Integer
             Dim Target As Integer = EstacionMMB03(0).IndexOf(idMMB03)
             Dim FechaIniOriginal As Date = FechaIni
@@ -310,7 +309,7 @@ Partial Module ModEstructura
                 For J As Integer = 0 To ProfundidadesConfiguradas.Count - 1
                     ' Decimal commas are turned into points so that SQL reads each depth as a
                     ' number.
-                    strAux += " profundidadCTD = " + ProfundidadesConfiguradas(J).ToString.Replace(",", ".") + " OR"
+                    strAux += " profundidadCTD = " + ProfundidadesConfiguradas(J).Replace(",", ".") + " OR"
                 Next
                 'Cerramos el grupo que nos permite nº de filas
                 strAux += ") AND "

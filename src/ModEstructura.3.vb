@@ -355,11 +355,11 @@ Partial Module ModEstructura
             Dim MySQLDataAdapter As New MySqlDataAdapter
 
             ' Generar consulta
-            SQL = "SELECT MIN(numfila" & Cte_Sensor.ToString & ") AS minFila, MAX(numfila" & Cte_Sensor.ToString & ") AS maxFila " & _
-                   "FROM " & Cte_Sensor.ToString & "_datos " & _
+            SQL = "SELECT MIN(numfila" & Cte_Sensor & ") AS minFila, MAX(numfila" & Cte_Sensor & ") AS maxFila " & _
+                   "FROM " & Cte_Sensor & "_datos " & _
                    "WHERE idMMB03=" & EstacionMMB03(IndEst).MMB03_ID & _
-                   " AND @fecha1 <= ADDTIME(fecha" & Cte_Sensor.ToString & ", hora" & Cte_Sensor.ToString & ")" & _
-                   " AND ADDTIME(fecha" & Cte_Sensor.ToString & ", hora" & Cte_Sensor.ToString & ")  <= @fecha2"
+                   " AND @fecha1 <= ADDTIME(fecha" & Cte_Sensor & ", hora" & Cte_Sensor & ")" & _
+                   " AND ADDTIME(fecha" & Cte_Sensor & ", hora" & Cte_Sensor & ")  <= @fecha2"
             ' Obtener tabla
             If ObtenerTabla_EntreFechas(SQL, MySQLDataAdapter, DT, FechaIni, FechaFin) Then
                 ' MIN and MAX over no matching rows give NULL, and IsNumeric rejects NULL, so that

@@ -75,9 +75,7 @@ Partial Public Class frmSuperGridResultados
             StyleDocum = StyleDocum & StyleConf & "[CONFIGSG]"
 
             'Guardar Styledocum en archivo>
-            Dim currentConfigSG = My.Settings.ConfigSuperGrid
-            currentConfigSG = currentConfigSG & StyleDocum
-            My.Settings.ConfigSuperGrid = currentConfigSG
+            My.Settings.ConfigSuperGrid &= StyleDocum
             My.Settings.Save()
 
             lstConf.Add(nombreConf, Configuracion)
